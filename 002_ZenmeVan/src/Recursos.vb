@@ -1,0 +1,8 @@
+''' <summary>
+''' Holds only Shared members, so callers use it without creating an instance.
+''' </summary>
+Public Class Recursos
+    Public Shared Function TraduccionCuest_Requerida(ByVal strCultura As String) As String
+        Return ""
+    End Function
+End Class
