@@ -296,12 +296,12 @@ Public Class cCollectionEncuestaRespuesta
         strIDs = strIDs.Substring(0, strIDs.Length - 1)
         ' IDEncuesta is returned under the name Container, and the remaining names match the
         ' keys read in LoadDataProperties.
-        Dim SelectSqlCommand As New OleDb.OleDbCommand("SELECT Identifier, IDEncuesta As [Container], [IDCuestion], [Respuesta], [IDValor], [OtroValor] FROM " + _
+        Dim cmdSelect As New OleDb.OleDbCommand("SELECT Identifier, IDEncuesta As [Container], [IDCuestion], [Respuesta], [IDValor], [OtroValor] FROM " + _
                                          Me.NameTable + _
                                          " WHERE IDEncuesta IN(" + strIDs + ")", _
                                          CType(brasaRio.Config.Common.Config.ConnectionBD, System.Data.OleDb.OleDbConnection))
-        SelectSqlCommand.CommandType = CommandType.Text
-        SelectSqlCommand.Transaction = CType(Me.GetTransaction(), OleDb.OleDbTransaction)
+        cmdSelect.CommandType = CommandType.Text
+        cmdSelect.Transaction = CType(Me.GetTransaction(), OleDb.OleDbTransaction)
         Return SelectSqlCommand
       ' Any provider other than SQL or OleDb gets no command.
       Case Else

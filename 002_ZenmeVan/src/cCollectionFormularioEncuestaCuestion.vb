@@ -302,7 +302,7 @@ Public Class cCollectionFormularioEncuestaCuestion
         ' as the maximum.
         For intCount As Integer = 0 To Count - 1
             'Hay que tener en cuenta que si está eliminado no se tiene en cuenta el ultimo orden
-            If Me(intCount).StateItem <> cDetailsFD.enumStateDetail.Delete AndAlso intUltimoOrden < Me(intCount).Orden Then intUltimoOrden = Me(intCount).Orden
+            If Me(intCount).StateItem <> cDetailsFD.enumStateDetail.UDeleted AndAlso intUltimoOrden < Me(intCount).Orden Then intUltimoOrden = Me(intCount).Orden
         Next
         Return intUltimoOrden
     End Function

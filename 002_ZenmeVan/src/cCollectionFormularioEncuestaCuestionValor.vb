@@ -255,7 +255,7 @@ Public Class cCollectionFormularioEncuestaCuestionValor
 
         intOrden = 0
         For intIndice = 0 To Count - 1
-            If Not Me(intIndice).StateItem = cDetailsFD.enumStateDetail.Deleted Then
+            If Not Me(intIndice).StateItem = cDetailsFD.enumStateDetail.UDeleted Then
                 If intOrden < Me(intIndice).Orden Then
                     intOrden = Me(intIndice).Orden
                 End If

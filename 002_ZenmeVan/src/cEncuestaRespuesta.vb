@@ -169,27 +169,27 @@ Public Class cEncuestaRespuesta
 
       Case Nucleo.enumTypeProvaiderBD.SQL
 
-        Dim InsertSqlCommand As New SqlClient.SqlCommand(Me.NameTable + "_SPI", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
-        InsertSqlCommand.CommandType = CommandType.StoredProcedure
-        InsertSqlCommand.Transaction = CType(Me.GetTransaction(), SqlClient.SqlTransaction)
+        Dim cmdInsert As New SqlClient.SqlCommand(Me.NameTable + "_SPI", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
+        cmdInsert.CommandType = CommandType.StoredProcedure
+        cmdInsert.Transaction = CType(Me.GetTransaction(), SqlClient.SqlTransaction)
 
         ' Declared as output, so the stored procedure fills it in rather than receiving it.
-        With InsertSqlCommand.Parameters.Add(New SqlClient.SqlParameter("@IDNew", SqlDbType.Int))
+        With cmdInsert.Parameters.Add(New SqlClient.SqlParameter("@IDNew", SqlDbType.Int))
           .Direction = ParameterDirection.Output
         End With
 
-        With InsertSqlCommand.Parameters.Add("@IDContainer", SqlDbType.Int)
+        With cmdInsert.Parameters.Add("@IDContainer", SqlDbType.Int)
           ' The container's Identifier is the survey this answer belongs to. The OleDb insert
           ' writes it to IDEncuesta.
           .Value = Me.Container.Identifier
         End With
-        With InsertSqlCommand.Parameters.Add("@IDCuestion", SqlDbType.Int)
+        With cmdInsert.Parameters.Add("@IDCuestion", SqlDbType.Int)
           .Value = p_intIDCuestion
         End With
-        With InsertSqlCommand.Parameters.Add("@Respuesta", SqlDbType.VarChar)
+        With cmdInsert.Parameters.Add("@Respuesta", SqlDbType.VarChar)
           .Value = brasaRio.Properties.PopertyValueBD.GetValueString(p_strRespuesta)
         End With
-        With InsertSqlCommand.Parameters.Add("@IDValor", SqlDbType.Int)
+        With cmdInsert.Parameters.Add("@IDValor", SqlDbType.Int)
           ' A parameter whose Value is Nothing is not sent as NULL in ADO.NET. An empty IDValor
           ' is therefore passed as DBNull.Value.
           If p_intIDValor.HasValue Then
@@ -198,43 +198,43 @@ Public Class cEncuestaRespuesta
             .Value = DBNull.Value
           End If
         End With
-        With InsertSqlCommand.Parameters.Add("@OtroValor", SqlDbType.Bit)
+        With cmdInsert.Parameters.Add("@OtroValor", SqlDbType.Bit)
           .Value = p_boolOtroValor
         End With
 
-        Return InsertSqlCommand
+        Return cmdInsert
 
       Case Nucleo.enumTypeProvaiderBD.OleDb
 
         ' OleDb placeholders are positional, so parameters must be added in the same order as
         ' the column list. Their names are ignored.
-        Dim InsertSqlCommand As New OleDb.OleDbCommand("INSERT INTO [" + Me.NameTable + _
+        Dim cmdInsert As New OleDb.OleDbCommand("INSERT INTO [" + Me.NameTable + _
           "] ([IDEncuesta], [IDCuestion], [Respuesta], [IDValor], [OtroValor]) VALUES(?, ?, ?, ?, ?)", _
           CType(brasaRio.Config.Common.Config.ConnectionBD, System.Data.OleDb.OleDbConnection))
-        InsertSqlCommand.CommandType = CommandType.Text
-        InsertSqlCommand.Transaction = CType(Me.GetTransaction(), OleDb.OleDbTransaction)
+        cmdInsert.CommandType = CommandType.Text
+        cmdInsert.Transaction = CType(Me.GetTransaction(), OleDb.OleDbTransaction)
 
-        With InsertSqlCommand.Parameters.Add("@IDContainer", OleDb.OleDbType.Integer)
+        With cmdInsert.Parameters.Add("@IDContainer", OleDb.OleDbType.Integer)
           .Value = Me.Container.Identifier
         End With
-        With InsertSqlCommand.Parameters.Add("@IDCuestion", OleDb.OleDbType.Integer)
+        With cmdInsert.Parameters.Add("@IDCuestion", OleDb.OleDbType.Integer)
           .Value = p_intIDCuestion
         End With
-        With InsertSqlCommand.Parameters.Add("@Respuesta", OleDb.OleDbType.VarChar)
+        With cmdInsert.Parameters.Add("@Respuesta", OleDb.OleDbType.VarChar)
           .Value = brasaRio.Properties.PopertyValueBD.GetValueString(p_strRespuesta)
         End With
-        With InsertSqlCommand.Parameters.Add("@IDValor", OleDb.OleDbType.Integer)
+        With cmdInsert.Parameters.Add("@IDValor", OleDb.OleDbType.Integer)
           If p_intIDValor.HasValue Then
             .Value = p_intIDValor
           Else
             .Value = DBNull.Value
           End If
         End With
-        With InsertSqlCommand.Parameters.Add("@OtroValor", OleDb.OleDbType.Boolean)
+        With cmdInsert.Parameters.Add("@OtroValor", OleDb.OleDbType.Boolean)
           .Value = p_boolOtroValor
         End With
 
-        Return InsertSqlCommand
+        Return cmdInsert
 
       Case Else
         Return Nothing
@@ -250,63 +250,63 @@ Public Class cEncuestaRespuesta
 
         ' The stored procedure binds its parameters by name, so their order is free here, unlike
         ' in the OleDb branch.
-        Dim UpdateSqlCommand As New SqlClient.SqlCommand(Me.NameTable + "_SPU", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
-        UpdateSqlCommand.CommandType = CommandType.StoredProcedure
-        UpdateSqlCommand.Transaction = CType(Me.GetTransaction(), SqlClient.SqlTransaction)
+        Dim cmdUpdate As New SqlClient.SqlCommand(Me.NameTable + "_SPU", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
+        cmdUpdate.CommandType = CommandType.StoredProcedure
+        cmdUpdate.Transaction = CType(Me.GetTransaction(), SqlClient.SqlTransaction)
 
-        With UpdateSqlCommand.Parameters.Add("@Identifier", SqlDbType.Int)
+        With cmdUpdate.Parameters.Add("@Identifier", SqlDbType.Int)
           .Value = Me.Identifier
         End With
-        With UpdateSqlCommand.Parameters.Add("@IDCuestion", SqlDbType.Int)
+        With cmdUpdate.Parameters.Add("@IDCuestion", SqlDbType.Int)
           .Value = p_intIDCuestion
         End With
-        With UpdateSqlCommand.Parameters.Add("@Respuesta", SqlDbType.VarChar)
+        With cmdUpdate.Parameters.Add("@Respuesta", SqlDbType.VarChar)
           .Value = brasaRio.Properties.PopertyValueBD.GetValueString(p_strRespuesta)
         End With
-        With UpdateSqlCommand.Parameters.Add("@IDValor", SqlDbType.Int)
+        With cmdUpdate.Parameters.Add("@IDValor", SqlDbType.Int)
           If p_intIDValor.HasValue Then
             .Value = p_intIDValor
           Else
             .Value = DBNull.Value
           End If
         End With
-        With UpdateSqlCommand.Parameters.Add("@OtroValor", SqlDbType.Bit)
+        With cmdUpdate.Parameters.Add("@OtroValor", SqlDbType.Bit)
           .Value = p_boolOtroValor
         End With
 
-        Return UpdateSqlCommand
+        Return cmdUpdate
 
       Case Nucleo.enumTypeProvaiderBD.OleDb
 
-        Dim UpdateSqlCommand As New OleDb.OleDbCommand("UPDATE [" + Me.NameTable + _
+        Dim cmdUpdate As New OleDb.OleDbCommand("UPDATE [" + Me.NameTable + _
           "] SET [IDCuestion] = ?, [Respuesta] = ?, [IDValor] = ?, [OtroValor] = ?" + _
           " WHERE Identifier = ?", _
           CType(brasaRio.Config.Common.Config.ConnectionBD, System.Data.OleDb.OleDbConnection))
-        UpdateSqlCommand.CommandType = CommandType.Text
-        UpdateSqlCommand.Transaction = CType(Me.GetTransaction(), OleDb.OleDbTransaction)
+        cmdUpdate.CommandType = CommandType.Text
+        cmdUpdate.Transaction = CType(Me.GetTransaction(), OleDb.OleDbTransaction)
 
-        With UpdateSqlCommand.Parameters.Add("@IDCuestion", OleDb.OleDbType.Integer)
+        With cmdUpdate.Parameters.Add("@IDCuestion", OleDb.OleDbType.Integer)
           .Value = p_intIDCuestion
         End With
-        With UpdateSqlCommand.Parameters.Add("@Respuesta", OleDb.OleDbType.VarChar)
+        With cmdUpdate.Parameters.Add("@Respuesta", OleDb.OleDbType.VarChar)
           .Value = brasaRio.Properties.PopertyValueBD.GetValueString(p_strRespuesta)
         End With
-        With UpdateSqlCommand.Parameters.Add("@IDValor", OleDb.OleDbType.Integer)
+        With cmdUpdate.Parameters.Add("@IDValor", OleDb.OleDbType.Integer)
           If p_intIDValor.HasValue Then
             .Value = p_intIDValor
           Else
             .Value = DBNull.Value
           End If
         End With
-        With UpdateSqlCommand.Parameters.Add("@OtroValor", OleDb.OleDbType.Boolean)
+        With cmdUpdate.Parameters.Add("@OtroValor", OleDb.OleDbType.Boolean)
           .Value = p_boolOtroValor
         End With
         ' Added last because the WHERE placeholder is the last "?" in the statement text.
-        With UpdateSqlCommand.Parameters.Add("@Identifier", OleDb.OleDbType.Integer)
+        With cmdUpdate.Parameters.Add("@Identifier", OleDb.OleDbType.Integer)
           .Value = Me.Identifier
         End With
 
-        Return UpdateSqlCommand
+        Return cmdUpdate
 
       Case Else
         Return Nothing

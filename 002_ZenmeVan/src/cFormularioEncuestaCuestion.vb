@@ -369,7 +369,7 @@ Public Class cFormularioEncuestaCuestion
 
         For indice As Integer = 0 To Me.Valores.Count - 1
             ' Any state other than Delete counts, including new and unchanged items.
-            If Me.Valores(indice).StateItem <> cDetailsFD.enumStateDetail.Delete Then
+            If Me.Valores(indice).StateItem <> cDetailsFD.enumStateDetail.UDeleted Then
                 resto += 1
             End If
         Next

@@ -247,7 +247,7 @@ Public Class cPublicador
     Protected Overrides Function InsertSqlCommand() As System.Data.IDbCommand
         Select Case Nucleo.TypeProvaiderBD
             Case Nucleo.enumTypeProvaiderBD.SQL
-                Dim cmSave As New SqlClient.SqlCommand(NameTable & "_SPI", CType(Config.ConnectionBD, SqlClient.SqlConnection))
+                Dim cmSave As New SqlClient.SqlCommand(NameTable & "_SPI", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
                 cmSave.CommandType = CommandType.StoredProcedure
                 cmSave.Transaction = CType(GetTransaction(), SqlClient.SqlTransaction)
 
@@ -323,7 +323,7 @@ Public Class cPublicador
                 Dim cmSave As New OleDb.OleDbCommand( _
                     "INSERT INTO [" & NameTable & _
                         "] ([Nombre], [Apellidos], [email], [Empresa], [Cargo], [Activo], [IDIdioma], [Tipo], [IdentAddS], [Password], [Registrado], [MailHost], [MailPort], [MailUser], [MailPassword]) " & _
-                    "VALUES(?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", CType(Config.ConnectionBD, OleDb.OleDbConnection))
+                    "VALUES(?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", CType(brasaRio.Config.Common.Config.ConnectionBD, OleDb.OleDbConnection))
                 cmSave.CommandType = CommandType.Text
                 cmSave.Transaction = CType(GetTransaction(), OleDb.OleDbTransaction)
 
@@ -378,9 +378,9 @@ Public Class cPublicador
     End Function
 
     Protected Overrides Function UpdateSqlCommand() As System.Data.IDbCommand
-        Select Case brasaRio.Nucleo.TypeProvaiderBD
+        Select Case Nucleo.TypeProvaiderBD
             Case Nucleo.enumTypeProvaiderBD.SQL
-                Dim cmSave As New SqlClient.SqlCommand(NameTable & "_SPU", CType(Config.ConnectionBD, SqlClient.SqlConnection))
+                Dim cmSave As New SqlClient.SqlCommand(NameTable & "_SPU", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
                 cmSave.CommandType = CommandType.StoredProcedure
                 cmSave.Transaction = CType(GetTransaction(), SqlClient.SqlTransaction)
 
@@ -457,7 +457,7 @@ Public Class cPublicador
                         "[MailUser] = ?, " & _
                         "[MailPassword] = ? " & _
                     "WHERE Identifier = " & Identifier, _
-                    CType(Config.ConnectionBD, OleDb.OleDbConnection))
+                    CType(brasaRio.Config.Common.Config.ConnectionBD, OleDb.OleDbConnection))
                 cmSave.CommandType = CommandType.Text
                 cmSave.Transaction = CType(GetTransaction(), OleDb.OleDbTransaction)
 
@@ -511,13 +511,13 @@ Public Class cPublicador
     End Function
 
     Public Shared Function FindSqlCommand() As System.Data.IDbCommand
-        Select Case brasaRio.Nucleo.TypeProvaiderBD
+        Select Case Nucleo.TypeProvaiderBD
             Case Nucleo.enumTypeProvaiderBD.SQL
                 Dim _NameVF As String = "PUBLICADOR_VF"
-                FindSqlCommand = New SqlClient.SqlCommand("SELECT  * FROM " & _NameVF, CType(Config.ConnectionBD, SqlClient.SqlConnection))
+                FindSqlCommand = New SqlClient.SqlCommand("SELECT  * FROM " & _NameVF, CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
             Case Nucleo.enumTypeProvaiderBD.OleDb
                 Dim _NameVF As String = "PUBLICADOR_VF"
-                FindSqlCommand = New OleDb.OleDbCommand("SELECT  * FROM " & _NameVF, CType(Config.ConnectionBD, OleDb.OleDbConnection))
+                FindSqlCommand = New OleDb.OleDbCommand("SELECT  * FROM " & _NameVF, CType(brasaRio.Config.Common.Config.ConnectionBD, OleDb.OleDbConnection))
         End Select
     End Function
 
@@ -544,14 +544,14 @@ Public Class cPublicador
             Case Nucleo.enumTypeProvaiderBD.SQL
                 Dim cmProfile As New SqlClient.SqlCommand(
                                                             "SELECT TOP 1 Identifier " &
-                                                            "FROM PUBLICADOR", CType(Config.ConnectionBD, SqlClient.SqlConnection))
+                                                            "FROM PUBLICADOR", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
                 cmProfile.CommandType = CommandType.Text
                 Return cmProfile
 
             Case Nucleo.enumTypeProvaiderBD.OleDb
                 Dim cmProfile As New OleDb.OleDbCommand(
                                                             "SELECT TOP 1 Identifier " &
-                                                            "FROM PUBLICADOR", CType(Config.ConnectionBD, OleDb.OleDbConnection))
+                                                            "FROM PUBLICADOR", CType(brasaRio.Config.Common.Config.ConnectionBD, OleDb.OleDbConnection))
                 cmProfile.CommandType = CommandType.Text
                 Return cmProfile
 

@@ -1015,7 +1015,7 @@ Namespace BradeRen
                                         ByVal BeforeBradeRen As cBaseFD, _
                                         ByVal NewBradeRen As cBaseFD, _
                                         ByVal strNameproperty As String, _
-                                        ByVal boolAllowDBNull As Boolean, _
+                                        Optional ByVal boolAllowDBNull As Boolean = True, _
                                         Optional ByVal strCustomError As String = "") As Boolean
 
             If Not Common.Config.Opening Then
@@ -1501,8 +1501,8 @@ Namespace BradeRen
 
         Public Function ValidateInteger(ByVal strNameProperty As String, _
                                        ByVal intValue As Integer, _
-                                       ByVal intMinValue As Integer, _
-                                       ByVal intMaxValue As Integer, _
+                                       Optional ByVal intMinValue As Integer = 0, _
+                                       Optional ByVal intMaxValue As Integer = 0, _
                                        Optional ByVal strCustomError As String = "") As Integer
             Dim strTempError As String
             strTempError = DataValidationInteger(strNameProperty, _

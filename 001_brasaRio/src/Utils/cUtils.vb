@@ -109,7 +109,7 @@ Namespace Utils
             Try
                 Dim typClass As Type
 
-                typClass = Type.GetType(strRootClass & "," & strAssembly)
+                typClass = System.Type.GetType(strRootClass & "," & strAssembly)
 
                 If Parameters Is Nothing Then
                     Return Activator.CreateInstance(typClass)

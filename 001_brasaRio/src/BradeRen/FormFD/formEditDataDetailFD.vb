@@ -154,8 +154,8 @@ Public Class formEditDataDetailFD
     ''' </summary>
     Private Function IndexDetail() As Int32
         Dim intIndexDetail As Int32
-        Dim objDetails As cBaseFD.cDetailsFD
-        Dim objBaseDetail As cBaseFD
+        Dim objDetails As cBaseFD.cCollectionDetailsFD
+        Dim objBaseDetail As cBaseFD.cDetailsFD
         '*************************************************************************************
         'Buscar el indice del detalle actual
         '*************************************************************************************
@@ -175,8 +175,8 @@ Public Class formEditDataDetailFD
     ''' </summary>
     Private Function NextIndex(ByVal intIndexDetail As Int32) As Int32
         Dim i As Int32
-        Dim objBaseDetail As cBaseFD
-        Dim objDetails As cBaseFD.cDetailsFD
+        Dim objBaseDetail As cBaseFD.cDetailsFD
+        Dim objDetails As cBaseFD.cCollectionDetailsFD
         '*************************************************************************************
         'Buscar el primer indice no borrado
         '*************************************************************************************
@@ -199,8 +199,8 @@ Public Class formEditDataDetailFD
     ''' </summary>
     Private Function PreviousIndex(ByVal intIndexDetail As Int32) As Int32
         Dim i As Int32
-        Dim objBaseDetail As cBaseFD
-        Dim objDetails As cBaseFD.cDetailsFD
+        Dim objBaseDetail As cBaseFD.cDetailsFD
+        Dim objDetails As cBaseFD.cCollectionDetailsFD
         '*************************************************************************************
         'Buscar el primer indice no borrado
         '*************************************************************************************

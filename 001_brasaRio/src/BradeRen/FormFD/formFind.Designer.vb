@@ -18,7 +18,7 @@ Partial Class formFind
     Friend WithEvents pnlTop As System.Windows.Forms.Panel
     Friend WithEvents pnlFill As System.Windows.Forms.Panel
     Friend WithEvents pnlBottom As System.Windows.Forms.Panel
-    Friend WithEvents dgrdResult As brasaRio.DataGridFindFD
+    Friend WithEvents dgrdResult As brasaRio.BradeRen.FormFD.DataGridFindFD
     Friend WithEvents bttOk As System.Windows.Forms.Button
     Friend WithEvents bttCancel As System.Windows.Forms.Button
     Friend WithEvents txtFiltro As System.Windows.Forms.TextBox
@@ -42,7 +42,7 @@ Partial Class formFind
         Me.chkEnter = New System.Windows.Forms.CheckBox
         Me.txtFiltro = New System.Windows.Forms.TextBox
         Me.pnlFill = New System.Windows.Forms.Panel
-        Me.dgrdResult = New brasaRio.DataGridFindFD
+        Me.dgrdResult = New brasaRio.BradeRen.FormFD.DataGridFindFD
         Me.pnlBottom = New System.Windows.Forms.Panel
         Me.bttCancel = New System.Windows.Forms.Button
         Me.bttOk = New System.Windows.Forms.Button
