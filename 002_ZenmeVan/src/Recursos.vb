@@ -3,6 +3,6 @@
 ''' </summary>
 Public Class Recursos
     Public Shared Function TraduccionCuest_Requerida(ByVal strCultura As String) As String
-        Return ""
+        Return My.Resources.ResourceManager.GetString("TraduccionCuest_Requerida", New Globalization.CultureInfo(strCultura))
     End Function
 End Class
