@@ -421,7 +421,8 @@ Namespace BradeRen
         End Sub
 
         Private Sub PadreAbierto(ByVal Sender As cBaseFD)
-            RaiseEvent eOpen(Me, New cArgumentEvent)
+            ' The root raises its own eOpen at the end of OpenData.
+            If Sender IsNot Me Then RaiseEvent eOpen(Me, New cArgumentEvent)
             RemoveHandler Common.Config.eOpenFull, AddressOf PadreAbierto
         End Sub
 
@@ -1977,7 +1978,7 @@ Namespace BradeRen
             End Property
 
             ''' <summary>
-            ''' Looks an item up by the identifier it had when it was added.
+            ''' Looks an item up by its identifier: the temporary one until the item is saved.
             ''' </summary>
             Public ReadOnly Property ItemID(ByVal Identifier As Integer) As cDetailsFD
                 Get
@@ -2247,11 +2248,16 @@ Namespace BradeRen
             End Sub
 
             ''' <summary>
-            ''' Clears the deleted items once their DELETE commands are committed. A rollback leaves
-            ''' them queued for the next save.
+            ''' Clears the deleted items once their DELETE commands are committed, and keys the items
+            ''' again by their saved identifiers. A rollback leaves them queued for the next save.
             ''' </summary>
             Friend Overrides Sub TransactionFD_OnCommit()
+                MyBase.TransactionFD_OnCommit()
                 Me.IniItemsDeleted()
+                p_hshKeys.Clear()
+                For Each objD As cDetailsFD In p_arrItems
+                    p_hshKeys.Add("ID" & objD.Identifier.ToString, objD)
+                Next
             End Sub
 
         End Class
