@@ -151,13 +151,14 @@ Public Class DataTableEdit
 
     ''' <summary>
     ''' NewRowFromBuilder cannot take extra arguments. The item is left in p_RowDetailItem for it to
-    ''' pick up while NewRow runs.
+    ''' pick up while NewRow runs, and cleared after, so a row a bound grid adds makes a new item.
     ''' </summary>
     Private Function NewRowEdit(ByVal objRowDetailItem As cBaseFD.cDetailsFD) As DataRowEdit
 
         p_RowDetailItem = objRowDetailItem
 
-        Return CType(NewRow(), DataRowEdit)
+        NewRowEdit = CType(NewRow(), DataRowEdit)
+        p_RowDetailItem = Nothing
 
     End Function
 
