@@ -373,4 +373,52 @@ Public Class FrameworkTests
         Assert.Equal(Estado.UInserted, objQ2.Valores(1).StateItem)
         Assert.Equal(2, objQ1.Valores.Count)
     End Sub
+    ' B9: the questions' table mirrors the collection: items added or deleted make or drop rows,
+    ' rows added or deleted through the grid's view make or drop items, cells and properties
+    ' follow each other.
+    <Fact>
+    Public Sub DataTableEditMirrorsTheCollectionBothWays()
+        Dim objForm = NewFormulario("B9", NewIdioma("B9"))
+        Dim objQ1 = AddCuestion(objForm, "q1")
+        Dim dtEdit = objForm.Cuestiones.DTEdit()
+        Dim objQ2 = AddCuestion(objForm, "q2")
+        Assert.Equal(2, dtEdit.Rows.Count)
+        Assert.Same(objQ2, CType(dtEdit.Rows(1), brasaRio.BradeRen.DataTableEdit.DataRowEdit).ItemDetail)
+
+        objQ2.Requerida = True
+        Assert.Equal(True, dtEdit.Rows(1)("Requerida"))
+        dtEdit.Rows(0)("Tipo") = CByte(cFormularioEncuestaCuestion.TipoCuestion.Numero)
+        Assert.Equal(cFormularioEncuestaCuestion.TipoCuestion.Numero, objQ1.Tipo)
+
+        objForm.Cuestiones.DeleteItem(objQ1)
+        Assert.Equal(1, dtEdit.Rows.Count)
+        Assert.Equal(1, dtEdit.Rows(0)("Orden"))
+
+        Dim objRowView = dtEdit.DefaultView.AddNew()
+        objRowView.EndEdit()
+        Assert.Equal(2, objForm.Cuestiones.Count)
+        Assert.Equal(2, dtEdit.Rows.Count)
+        Assert.NotSame(objQ2, objForm.Cuestiones(1))
+        Assert.Same(objForm.Cuestiones(1), CType(objRowView.Row, brasaRio.BradeRen.DataTableEdit.DataRowEdit).ItemDetail)
+
+        dtEdit.DefaultView(0).Delete()
+        Assert.Equal(1, objForm.Cuestiones.Count)
+        Assert.Equal(1, dtEdit.Rows.Count)
+        Assert.NotSame(objQ2, objForm.Cuestiones(0))
+    End Sub
+    ' B8: an image is written as the bytes of its own format and reads back as the same picture;
+    ' bytes that are no image read as none.
+    <Fact>
+    Public Sub ImagesTravelAsTheBytesOfTheirFormat()
+        Dim objBitmap As New Bitmap(3, 2)
+        objBitmap.SetPixel(2, 1, Color.Red)
+        Dim stmPng As New IO.MemoryStream
+        objBitmap.Save(stmPng, Imaging.ImageFormat.Png)
+        Dim objImage = PopertyValueBD.SetValueImage(stmPng.ToArray)
+        Dim objBack = CType(PopertyValueBD.SetValueImage(PopertyValueBD.GetValueImage(objImage)), Bitmap)
+        Assert.Equal(Imaging.ImageFormat.Png, objBack.RawFormat)
+        Assert.Equal(New Size(3, 2), objBack.Size)
+        Assert.Equal(Color.Red.ToArgb, objBack.GetPixel(2, 1).ToArgb)
+        Assert.Null(PopertyValueBD.SetValueImage(New Byte() {1, 2, 3}))
+    End Sub
 End Class
