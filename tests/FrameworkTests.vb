@@ -98,7 +98,23 @@ Public Class FrameworkTests
         Assert.Equal(2, colContactos.Count)
         Assert.Equal("B2 idioma", colContactos(0).Contacto.Idioma.Idioma)
         Assert.Same(colContactos(0).Contacto.Idioma, colContactos(1).Contacto.Idioma)
+
+        ' A collection marked OpenClass loads with its master (read before the open, it is not
+        ' read again after it).
+        Dim objHooked As New cFormularioHooked
+        objHooked.Contactos.OpenClass = True
+        objHooked.OpenHere(objForm.Identifier)
+        Assert.Equal(2, objHooked.Contactos.Count)
+        Assert.Equal("B2 c2", objHooked.Contactos(1).Contacto.Nombre)
     End Sub
+
+    ''' <summary>A survey form with OpenData in reach, as cFormularioEncuesta.Open calls it, so a
+    ''' caller can set up the object before the load.</summary>
+    Private Class cFormularioHooked : Inherits cFormularioEncuesta
+        Public Sub OpenHere(ByVal intIdentifier As Integer)
+            Assert.Same(Me, OpenData(intIdentifier))
+        End Sub
+    End Class
 
     ' B3: a new form is inserted with its questions in one transaction; then its name, a changed
     ' question, a deleted one and a new one are saved together.
@@ -243,8 +259,8 @@ Public Class FrameworkTests
         End Try
     End Sub
 
-    ''' <summary>An ordinary language with one extra: OpenData in reach, as cIdioma.Open calls it, so
-    ''' handlers can be attached before the load.</summary>
+    ''' <summary>A language with OpenData in reach, as cIdioma.Open calls it, so handlers can be
+    ''' attached before the load.</summary>
     Private Class cIdiomaHooked : Inherits cIdioma
         Public Function OpenHere(ByVal intIdentifier As Integer) As cIdioma
             Return CType(OpenData(intIdentifier), cIdioma)
@@ -420,5 +436,42 @@ Public Class FrameworkTests
         Assert.Equal(New Size(3, 2), objBack.Size)
         Assert.Equal(Color.Red.ToArgb, objBack.GetPixel(2, 1).ToArgb)
         Assert.Null(PopertyValueBD.SetValueImage(New Byte() {1, 2, 3}))
+    End Sub
+    ' B15: an error in a control's action is shown in a box with the message and every inner
+    ' message, and not thrown on. The path: F9 on a ComboBoxFDII opens its edit form through
+    ' ShowFormEdit, which fails here. Under Mono the box is a WinForms form; a timer on the same
+    ' thread copies its text as Ctrl+C does (the box's own copy) and closes it.
+    <Fact>
+    Public Sub ErrorBoxShowsTheMessageWithEveryInnerMessage()
+        Dim strShown As String = Nothing
+        Dim objThread As New Threading.Thread(
+            Sub()
+                Dim objTimer As New Timer With {.Interval = 200}
+                AddHandler objTimer.Tick,
+                    Sub()
+                        For Each frmBox As Form In Application.OpenForms
+                            objTimer.Stop()
+                            Dim msgCopy = Message.Create(frmBox.Handle, &H100, New IntPtr(Keys.Control Or Keys.C), IntPtr.Zero)
+                            frmBox.PreProcessMessage(msgCopy)
+                            strShown = Clipboard.GetText()
+                            frmBox.Close()
+                            Exit For
+                        Next
+                    End Sub
+                objTimer.Start()
+                Dim cboIdioma As New brasaRio.BradeRen.FormFD.ComboBoxFDII
+                cboIdioma.ShowFormEdit = Function(intID) As Form
+                                             Throw New InvalidOperationException("Edit form failed.", New Exception("Middle.", New Exception("Innermost.")))
+                                         End Function
+                CType(cboIdioma, brasaRio.BradeRen.FormFD.iKeyDown).NavigateEditForm()
+                objTimer.Dispose()
+            End Sub)
+        objThread.IsBackground = True
+        objThread.SetApartmentState(Threading.ApartmentState.STA)
+        objThread.Start()
+        Assert.True(objThread.Join(30000), "The error box was not closed.")
+        Assert.NotNull(strShown)
+        Assert.Contains("NavigateEditForm --> ", strShown)
+        Assert.Contains("Error:  Edit form failed." & vbNewLine & "Middle." & vbNewLine & "Innermost.", strShown)
     End Sub
 End Class
