@@ -116,11 +116,9 @@ Public Class cEncuesta : Inherits brasaRio.BradeRen.cBaseFD.cMasterFD
         p_dttFecha = brasaRio.Properties.PopertyValueBD.SetValueDate(drData("Fecha"))
         p_bytOrigen = brasaRio.Properties.PopertyValueBD.SetValueByte(drData("Origen"))
         p_intIDFormulario = brasaRio.Properties.PopertyValueBD.SetValueFK(drData("IDFormulario"))
-        ' The related form and contact are opened while the row is loaded, so each loaded
-        ' survey makes one more read for each of them that is set.
-        If p_intIDFormulario <> -1 Then
-            p_objFormulario = cFormularioEncuesta.Open(p_intIDFormulario)
-        End If
+        ' The contact is opened while the row is loaded. The form is opened on the first read of
+        ' Formulario, since cFormularioEncuesta.Open reads its languages, which a load in progress
+        ' has not read yet.
         p_intIDContacto = brasaRio.Properties.PopertyValueBD.SetValueFK(drData("IDContacto"))
         If p_intIDContacto <> -1 Then
             p_objContacto = cContacto.Open(p_intIDContacto)
