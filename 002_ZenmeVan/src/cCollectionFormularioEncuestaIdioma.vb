@@ -203,6 +203,7 @@ Public Class cCollectionFormularioEncuestaIdioma
             ' Matches on the language identifier, the same key the checklist passes to AddItem.
             If Item(intCount).Idioma.Identifier = intIdentifier Then
                 DeleteItem(Item(intCount))
+                Exit For
             End If
         Next
     End Sub
