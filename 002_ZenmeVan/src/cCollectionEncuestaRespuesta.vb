@@ -78,7 +78,7 @@ Public Class cCollectionEncuestaRespuesta
       Private Sub UpdateIDValor()
 
         BeginInitData()
-        Me(Me.DTEdit.p_dtcIDValor) = ItemDetail.IDValor
+        Me(Me.DTEdit.p_dtcIDValor) = If(CObj(ItemDetail.IDValor), DBNull.Value)
         EndInitData()
 
       End Sub
