@@ -1724,6 +1724,7 @@ Namespace BradeRen
             ''' </summary>
             Public Function Delete(Optional ByVal objTransactionFD As cTransactionFD = Nothing) As Boolean
 
+                If ThrowEventBeforeDelete() Then Return False
                 Try
                     If objTransactionFD Is Nothing Then
                         SetIsTansacctionMy(True)
