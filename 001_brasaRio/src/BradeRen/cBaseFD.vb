@@ -2252,6 +2252,7 @@ Namespace BradeRen
             ''' them queued for the next save.
             ''' </summary>
             Friend Overrides Sub TransactionFD_OnCommit()
+                MyBase.TransactionFD_OnCommit()
                 Me.IniItemsDeleted()
             End Sub
 
