@@ -90,6 +90,14 @@ Public Class DataGridEditFD
 
     Public Event eDetailChanged As dDetailChanged
     Private WithEvents p_dtTableEdit As System.Data.DataTable
+    ' Mono's grid fails when a first row reaches a bound empty table, and its current cell then
+    ' stays stuck, so the grid lets go of the table while that row is added.
+    Private Sub p_dtTableEdit_RowChanging(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles p_dtTableEdit.RowChanging
+        If e.Action = System.Data.DataRowAction.Add AndAlso p_dtTableEdit.Rows.Count = 0 Then MyBase.DataSource = Nothing
+    End Sub
+    Private Sub p_dtTableEdit_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles p_dtTableEdit.RowChanged
+        If MyBase.DataSource Is Nothing Then MyBase.DataSource = p_dtTableEdit
+    End Sub
     Private Property TableEdit() As System.Data.DataTable
         Get
             Return p_dtTableEdit
@@ -206,6 +214,8 @@ Public Class DataGridEditFD
                     ' After the delete the selection is cleared and listeners are told there is no
                     ' current detail.
                     Detail.Container.DeleteItem(Detail)
+                    ' Binding again moves Mono's current cell off the removed row.
+                    DataSource = DataSource
                     RowSelect = Nothing
                     RowActual = KintROWINI
                     RaiseEvent eDetailChanged(Me, New cArgumentEventDataGridFD(Nothing))
@@ -236,6 +246,8 @@ Public Class DataGridEditFD
             frmEditDetail.WindowState = Windows.Forms.FormWindowState.Normal
             frmEditDetail.StartPosition = Windows.Forms.FormStartPosition.CenterParent
             frmEditDetail.ShowDialog()
+            ' A detail deleted in the form can leave Mono's current cell past the last row.
+            If CurrentRowIndex >= TableEdit.Rows.Count Then DataSource = DataSource
         End If
     End Sub
 
@@ -366,6 +378,10 @@ Public Class DataGridEditFD
         Protected Overloads Overrides Sub Edit(ByVal [source] As System.Windows.Forms.CurrencyManager, ByVal rowNum As Integer, ByVal bounds As System.Drawing.Rectangle, ByVal [readOnly] As Boolean, ByVal instantText As String, ByVal cellIsVisible As Boolean)
             ' Same as the text column: reports the row instead of editing.
             RaiseEvent eBeforeEdit(Me, New cArgumentEventBeforeEdit(rowNum, source.Current.Row))
+        End Sub
+        ' Nothing is edited, so nothing to abort; Mono's Abort reads the current cell and fails on
+        ' an empty grid.
+        Protected Overrides Sub Abort(ByVal rowNum As Integer)
         End Sub
     End Class
 

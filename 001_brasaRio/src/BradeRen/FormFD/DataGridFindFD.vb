@@ -107,7 +107,7 @@ Namespace BradeRen.FormFD
         Private Sub DataGridColumnStyleFD_eBeforeEdit(ByVal sender As Object, ByVal e As cArgumentEventBeforeEdit)
             ' RowActual is -1 right after binding, so the first edit always raises, with OldRowNum
             ' -1, even on row 0.
-            If RowActual <> e.RowNum Then
+            If RowActual <> e.RowNum OrElse e.Row IsNot RowSelect Then
                 RaiseEvent eRowCahnged(Me, New cArgumentEventRowCahnged(RowActual, e.RowNum, e.Row))
                 RowActual = e.RowNum
                 SetRowSelect(e.Row)

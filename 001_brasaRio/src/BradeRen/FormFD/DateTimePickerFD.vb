@@ -135,6 +135,11 @@ Namespace BradeRen.FormFD
             End If
         End Sub
 
+        ' Mono raises no CloseUp when a date is picked, only ValueChanged, with the button down.
+        Private Sub DateTimePickerFD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ValueChanged
+            If IsNull Then SetIsNull(False)
+        End Sub
+
         Private Sub DateTimePickerFD_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
             If e.KeyCode = Keys.Delete Then
                 Clear()

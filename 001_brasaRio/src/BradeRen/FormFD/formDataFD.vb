@@ -302,7 +302,13 @@ Namespace BradeRen.FormFD
         End Sub
         Private Sub formDataFD_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
             ' Cancelling the save prompt keeps the form open.
-            e.Cancel = SaveChanges()
+            Try
+                e.Cancel = SaveChanges()
+            Catch ex As Exception
+                ' A save refused on closing is shown, and the form stays open.
+                e.Cancel = True
+                cUtils.ThrowMessageError(True, MasterFD, ex, "Save")
+            End Try
         End Sub
 #End Region
 
