@@ -423,7 +423,7 @@ Public Class FrameworkTests
         Assert.NotSame(objQ2, objForm.Cuestiones(0))
     End Sub
     ' B8: an image is written as the bytes of its own format and reads back as the same picture;
-    ' bytes that are no image read as none.
+    ' bytes that are no image read as none; no image is stored as the blank NULLimg.
     <Fact>
     Public Sub ImagesTravelAsTheBytesOfTheirFormat()
         Dim objBitmap As New Bitmap(3, 2)
@@ -436,6 +436,8 @@ Public Class FrameworkTests
         Assert.Equal(New Size(3, 2), objBack.Size)
         Assert.Equal(Color.Red.ToArgb, objBack.GetPixel(2, 1).ToArgb)
         Assert.Null(PopertyValueBD.SetValueImage(New Byte() {1, 2, 3}))
+        ' No image is written as the blank NULLimg resource.
+        Assert.Equal(New Size(16, 16), PopertyValueBD.SetValueImage(PopertyValueBD.GetValueImage(Nothing)).Size)
     End Sub
     ' B15: an error in a control's action is shown in a box with the message and every inner
     ' message, and not thrown on. The path: F9 on a ComboBoxFDII opens its edit form through
