@@ -72,10 +72,10 @@ Public Class DataGridEditFD
 
     Friend Event eRowCahnged As dRowCahnged
     Private Sub DataGridColumnStyleFD_eBeforeEdit(ByVal sender As Object, ByVal e As cArgumentEventBeforeEdit)
-        ' Fires only when the row differs from the last one. eRowCahnged is raised before the
-        ' state update, so OldRowNum can be -1; eDetailChanged comes after, so its handlers see
-        ' the new row.
-        If Not RowActual = e.RowNum Then
+        ' Fires only when the row or its number differs from the last one (Mono first reports a
+        ' new row number with the old row). eRowCahnged is raised before the state update, so
+        ' OldRowNum can be -1; eDetailChanged comes after, so its handlers see the new row.
+        If Not RowActual = e.RowNum OrElse e.Row IsNot RowSelect Then
             RaiseEvent eRowCahnged(Me, New cArgumentEventRowCahnged(RowActual, e.RowNum, e.Row))
             RowActual = e.RowNum
             RowSelect = e.Row
