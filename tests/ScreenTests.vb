@@ -502,7 +502,7 @@ Public Class ScreenTests
         Dim strPng = IO.Path.Combine(IO.Path.GetTempPath, "B14" & Tag & ".png")
         Call New Bitmap(5, 4).Save(strPng, Imaging.ImageFormat.Png)
         Dim delPick As Action(Of Form) = Sub(dlg)
-                                             dlg.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.Text = "").Text = strPng
+                                             dlg.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = strPng
                                              dlg.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
                                          End Sub
         Dim lstValues As New List(Of Object)
