@@ -16,14 +16,6 @@ Public Class FrameworkTests
 
     Private Shared ReadOnly Tag As String = Guid.NewGuid.ToString("N").Substring(0, 8)
 
-    Private Shared Function NewIdioma(ByVal strIdioma As String) As cIdioma
-        Dim objIdioma As New cIdioma
-        objIdioma.Idioma = strIdioma
-        objIdioma.Cultura = "xx-XX"
-        objIdioma.Save()
-        Return objIdioma
-    End Function
-
     Private Shared Function NewContacto(ByVal strNombre As String, Optional ByVal objIdioma As cIdioma = Nothing) As cContacto
         Dim objContacto As New cContacto
         objContacto.Nombre = strNombre
@@ -67,7 +59,7 @@ Public Class FrameworkTests
     ' the questions load only when first read.
     <Fact>
     Public Sub OpenLoadsMasterAndFKObjectsInOneBatchAndCollectionsOnFirstRead()
-        Dim objIdioma = NewIdioma("B2 idioma")
+        Dim objIdioma = SurveyTests.NuevoIdioma("B2 idioma", "xx-XX")
         Dim objPublicador As New cPublicador
         objPublicador.Nombre = "B2"
         objPublicador.Idioma = objIdioma
@@ -120,7 +112,7 @@ Public Class FrameworkTests
     ' question, a deleted one and a new one are saved together.
     <Fact>
     Public Sub SaveInsertsANewTreeThenUpdatesInsertsAndDeletesItsDetails()
-        Dim objForm = NewFormulario("B3 " & Tag, NewIdioma("B3"))
+        Dim objForm = NewFormulario("B3 " & Tag, SurveyTests.NuevoIdioma("B3", "xx-XX"))
         Dim objQ1 = AddCuestion(objForm, "B3 q1")
         Dim objQ2 = AddCuestion(objForm, "B3 q2")
         objForm.Save()
@@ -152,7 +144,7 @@ Public Class FrameworkTests
     <Fact>
     Public Sub SaveRollsBackOnErrorAndCanBeCancelledOrLeftToTheCaller()
         Dim strNombre = "B3 rollback " & Tag
-        Dim objForm = NewFormulario(strNombre, NewIdioma("B3 rollback"))
+        Dim objForm = NewFormulario(strNombre, SurveyTests.NuevoIdioma("B3 rollback", "xx-XX"))
         Dim objQ = AddCuestion(objForm, "q")
         Dim intTempID = objQ.Identifier
         Dim delFail As dAfterSave = Sub(s, e) Throw New InvalidOperationException("insert refused")
@@ -200,7 +192,7 @@ Public Class FrameworkTests
     ' commits at once.
     <Fact>
     Public Sub DeleteInTheCallersTransactionOrItsOwn()
-        Dim objIdioma = NewIdioma("B4")
+        Dim objIdioma = SurveyTests.NuevoIdioma("B4", "xx-XX")
         Dim objTransaction As New cTransactionFD(Common.Config.ConnectionBD.BeginTransaction())
         Assert.True(objIdioma.Delete(objTransaction))
         objTransaction.Rollback()
@@ -226,7 +218,7 @@ Public Class FrameworkTests
     ' text) and leaves the property and the changed flag as they were.
     <Fact>
     Public Sub ValidationRejectsWithTheConfiguredMessageOrTheCustomText()
-        Dim objIdioma = NewIdioma("B5")
+        Dim objIdioma = SurveyTests.NuevoIdioma("B5", "xx-XX")
         Assert.Equal("The Idioma property does not allow null values.", Rejected("", Sub() objIdioma.Idioma = ""))
         Assert.Equal("Max length for the Cultura property cannot exceed 5 characters.", Rejected("es-ES-x", Sub() objIdioma.Cultura = "es-ES-x"))
         Assert.Equal("B5", objIdioma.Idioma)
@@ -272,7 +264,7 @@ Public Class FrameworkTests
     ' the rows written; a load raises IdentifierChanged and eOpen.
     <Fact>
     Public Sub ChangesBubbleToTheMasterAndSaveAndOpenRaiseTheirEvents()
-        Dim objIdioma = NewIdioma("B6")
+        Dim objIdioma = SurveyTests.NuevoIdioma("B6", "xx-XX")
         Dim objForm = NewFormulario("B6", objIdioma)
         Dim objQ = AddCuestion(objForm, "B6 q")
         Dim lstSaved As New List(Of String)
@@ -328,7 +320,7 @@ Public Class FrameworkTests
     ' before-events able to cancel; deleted contacts go at the next save, unsaved ones at once.
     <Fact>
     Public Sub DetailCollectionsAddDeleteAndFindTheirItems()
-        Dim objForm = NewFormulario("B7", NewIdioma("B7"))
+        Dim objForm = NewFormulario("B7", SurveyTests.NuevoIdioma("B7", "xx-XX"))
         Dim colContactos = objForm.Contactos
         Dim lstEvents As New List(Of String)
         Dim boolCancel As Boolean
@@ -371,7 +363,7 @@ Public Class FrameworkTests
     ' B7: Clone copies every item of another collection as new items to insert.
     <Fact>
     Public Sub CloneCopiesTheItemsAsNewOnes()
-        Dim objForm = NewFormulario("B7 clone", NewIdioma("B7 clone"))
+        Dim objForm = NewFormulario("B7 clone", SurveyTests.NuevoIdioma("B7 clone", "xx-XX"))
         Dim objQ1 = AddCuestion(objForm, "q1")
         objQ1.Tipo = cFormularioEncuestaCuestion.TipoCuestion.Lista
         For Each strValor In {"one", "two"}
@@ -394,7 +386,7 @@ Public Class FrameworkTests
     ' follow each other.
     <Fact>
     Public Sub DataTableEditMirrorsTheCollectionBothWays()
-        Dim objForm = NewFormulario("B9", NewIdioma("B9"))
+        Dim objForm = NewFormulario("B9", SurveyTests.NuevoIdioma("B9", "xx-XX"))
         Dim objQ1 = AddCuestion(objForm, "q1")
         Dim dtEdit = objForm.Cuestiones.DTEdit()
         Dim objQ2 = AddCuestion(objForm, "q2")
