@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Installs MariaDB where it is missing, starts it on 127.0.0.1, creates the AS_ENCUESTA database
-# and its login from 002_ZenmeVan/sql, then builds and starts the SQL Server stand-in
-# (stubs/SqlServer) on 127.0.0.1:1433 in front of it.
+# and its login from 002_ZenmeVan/sql where that database is missing (with --fresh, it drops it
+# first), then builds and starts the SQL Server stand-in (stubs/SqlServer) on 127.0.0.1:1433 in
+# front of it.
 set -euo pipefail
 cd "$(dirname "$0")/.."
 if ! command -v mariadbd >/dev/null; then
@@ -13,12 +14,15 @@ if ! mariadb-admin ping >/dev/null 2>&1; then
   (mariadbd-safe --bind-address=127.0.0.1 >/dev/null 2>&1 &)
   for i in $(seq 1 60); do mariadb-admin ping >/dev/null 2>&1 && break; sleep 1; done
 fi
-mariadb -e "DROP DATABASE IF EXISTS AS_ENCUESTA; CREATE DATABASE AS_ENCUESTA;
-  CREATE USER IF NOT EXISTS 'zenmevan'@'localhost' IDENTIFIED BY 'zenmevan';
-  CREATE USER IF NOT EXISTS 'zenmevan'@'127.0.0.1' IDENTIFIED BY 'zenmevan';
-  GRANT ALL ON AS_ENCUESTA.* TO 'zenmevan'@'localhost';
-  GRANT ALL ON AS_ENCUESTA.* TO 'zenmevan'@'127.0.0.1';"
-for f in 002_ZenmeVan/sql/*.sql; do mariadb AS_ENCUESTA < "$f"; done
+if [ "${1:-}" = --fresh ]; then mariadb -e "DROP DATABASE IF EXISTS AS_ENCUESTA;"; fi
+if ! mariadb -e "USE AS_ENCUESTA" 2>/dev/null; then
+  mariadb -e "CREATE DATABASE AS_ENCUESTA;
+    CREATE USER IF NOT EXISTS 'zenmevan'@'localhost' IDENTIFIED BY 'zenmevan';
+    CREATE USER IF NOT EXISTS 'zenmevan'@'127.0.0.1' IDENTIFIED BY 'zenmevan';
+    GRANT ALL ON AS_ENCUESTA.* TO 'zenmevan'@'localhost';
+    GRANT ALL ON AS_ENCUESTA.* TO 'zenmevan'@'127.0.0.1';"
+  for f in 002_ZenmeVan/sql/*.sql; do mariadb AS_ENCUESTA < "$f"; done
+fi
 pkill -f 'SqlServer.exe' || true
 dotnet build stubs/SqlServer/SqlServer.vbproj -v q -nologo >/dev/null
 (nohup mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe 1433 127.0.0.1 3306 >/tmp/sqlserver-standin.log 2>&1 &)

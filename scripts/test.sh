@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
-# Starts the database and its SQL Server stand-in, builds everything and runs the tests under Xvfb.
+# Starts a fresh database and its SQL Server stand-in, builds everything and runs the tests under Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
-bash scripts/database.sh
+bash scripts/database.sh --fresh
 xvfb-run -a dotnet test ZenmeVan.sln

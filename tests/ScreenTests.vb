@@ -383,7 +383,8 @@ Public Class ScreenTests
 
     ' B13: in the survey form's questions grid, the New button and F10 add a question and open the
     ' question form on it, the Edit button and F6 open it on the chosen row, the Delete button and
-    ' F7 delete the chosen row.
+    ' F7 delete the chosen row. Check boxes show their values from the first row on, and a clone
+    ' shows all its rows.
     <Fact>
     Public Sub QuestionsGridOpensTheQuestionFormFromButtonsAndKeys()
         Dim objForm = NewFormulario("B13 " & Tag, NewIdioma("B13"), "q1", "q2")
@@ -397,6 +398,16 @@ Public Class ScreenTests
                   frm.Show()
                   Dim grd = Ctl(Of DataGridFD)(frm, "grdCuestiones")
                   Dim colQ = frm.Formulario.Cuestiones
+                  ' Two required questions: the first row's check box paints as the second's does.
+                  colQ(0).Requerida = True
+                  colQ(1).Requerida = True
+                  Dim delPaint = Function(intRow As Integer)
+                                     Using bmp As New Bitmap(20, 16), g = Graphics.FromImage(bmp)
+                                         GetType(DataGridColumnStyle).GetMethod("Paint", Flags, Nothing, {GetType(Graphics), GetType(Rectangle), GetType(CurrencyManager), GetType(Integer)}, Nothing).Invoke(grd.Grid.TableStyles(0).GridColumnStyles("Requerida"), {g, New Rectangle(0, 0, 20, 16), grd.Grid.BindingContext(grd.Grid.DataSource), intRow})
+                                         Return Convert.ToBase64String(CType(New ImageConverter().ConvertTo(bmp, GetType(Byte())), Byte()))
+                                     End Using
+                                 End Function
+                  Assert.Equal(delPaint(1), delPaint(0))
                   Click(grd, "tobMenu", 0)
                   Key(grd.Grid, Keys.F10)
                   Assert.Equal(4, grd.Grid.DataSource.Rows.Count)
@@ -413,9 +424,14 @@ Public Class ScreenTests
                   Assert.Equal({objQ2, objNew}, {colQ(0), colQ(1)})
                   Assert.Equal(2, colQ.Count)
                   Assert.Equal(2, grd.Grid.DataSource.Rows.Count)
+                  ' Clone with the second row chosen: the clone's grid shows both of its rows.
+                  grd.Grid.CurrentCell = New DataGridCell(1, 0)
+                  Click(frm, "tobEditData", 4)
+                  Assert.Equal(2, grd.Grid.VisibleRowCount)
                   frm.Close()
               End Sub,
               delExit, delExit, delExit, delExit,
+              Reply(Messages.AskSaveChanges, DialogResult.No),
               Reply(Messages.AskSaveChanges, DialogResult.No))
     End Sub
 

@@ -115,6 +115,9 @@ Public Class DataGridEditFD
         End Get
         Set(ByVal ValueDataTableEdit As System.Data.DataTable)
             Try
+                ' Mono keeps the previous table's row selection, and the next row added then fails
+                ' on a selected row the new table lacks, so that row is never shown.
+                ResetSelection()
                 MyBase.DataSource = ValueDataTableEdit
                 TableEdit = ValueDataTableEdit
                 'Deja solo un style que contiene todas
@@ -382,6 +385,16 @@ Public Class DataGridEditFD
         ' Nothing is edited, so nothing to abort; Mono's Abort reads the current cell and fails on
         ' an empty grid.
         Protected Overrides Sub Abort(ByVal rowNum As Integer)
+        End Sub
+        ' Mono's base column starts out editing row 0 and paints that row from its empty editing
+        ' state until its own Edit runs, which never happens here; the first paint ends that edit.
+        Private p_boolEditEnded As Boolean
+        Protected Overloads Overrides Sub Paint(ByVal g As System.Drawing.Graphics, ByVal bounds As System.Drawing.Rectangle, ByVal [source] As System.Windows.Forms.CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As System.Drawing.Brush, ByVal foreBrush As System.Drawing.Brush, ByVal alignToRight As Boolean)
+            If Not p_boolEditEnded Then
+                p_boolEditEnded = True
+                MyBase.Abort(0)
+            End If
+            MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
         End Sub
     End Class
 

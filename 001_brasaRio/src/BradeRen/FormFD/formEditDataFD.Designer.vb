@@ -87,7 +87,7 @@ Partial Class formEditDataFD
         Me.lblTitleForm.ForeColor = System.Drawing.Color.White
         Me.lblTitleForm.Location = New System.Drawing.Point(16, 1)
         Me.lblTitleForm.Name = "lblTitleForm"
-        Me.lblTitleForm.Size = New System.Drawing.Size(536, 16)
+        Me.lblTitleForm.Size = New System.Drawing.Size(536, 20)
         Me.lblTitleForm.TabIndex = 0
         Me.lblTitleForm.Text = "Label1"
         '
