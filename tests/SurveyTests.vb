@@ -93,7 +93,7 @@ Public Class SurveyTests
         Dim objOpened = cPublicador.Open(objPublicador.Identifier)
         Assert.Equal("Sousa", objOpened.Apellidos)
         Assert.Equal("pt-PT", objOpened.Idioma.Cultura)
-        Assert.Equal("pass", objOpened.Password)
+        Assert.Equal("", objOpened.Password)
         Assert.Equal(25, objOpened.MailPort)
         objOpened.Empresa = "Encuestas SA"
         objOpened.Save()
@@ -358,6 +358,8 @@ Public Class SurveyTests
         Assert.Equal({"Survey", "Colour", "Red"}, {objForm.Traducciones(1).Nombre, objCuestion.Traducciones(1).Texto, objCuestion.Valores(0).Traducciones(1).TextoValor})
         objForm.Traducciones(0).Descripcion = "Sobre colores"
         Assert.Equal("Sobre colores", dtTraducciones.Rows(0)("Descripcion"))
+        dtTraducciones.Rows(0)("Descripcion") = DBNull.Value
+        Assert.Equal("", objForm.Traducciones(0).Descripcion)
 
         Dim objContacto As New cContacto
         objContacto.Nombre = "Rosa" : objContacto.email = "rosa@example.org" : objContacto.Save()
@@ -379,6 +381,8 @@ Public Class SurveyTests
         Assert.Equal(objCuestion.Valores(0).Identifier, dtRespuestas.Rows(0)("IDValor"))
         Assert.Equal({"Burdeos", True}, {dtRespuestas.Rows(1)("Respuesta"), dtRespuestas.Rows(1)("OtroValor")})
         Assert.Equal({objNota.Identifier, DBNull.Value}, {dtRespuestas.Rows(2)("IDCuestion"), dtRespuestas.Rows(2)("IDValor")})
+        dtRespuestas.Rows(0)("IDValor") = DBNull.Value
+        Assert.Null(CType(dtRespuestas.Rows(0), cCollectionEncuestaRespuesta.DataTableEditEncuestaRespuesta.DataRowEditEncuestaRespuesta).ItemDetail.IDValor)
         dtRespuestas.Rows(1)("Respuesta") = "Vino"
         Assert.Equal("Vino", CType(dtRespuestas.Rows(1), cCollectionEncuestaRespuesta.DataTableEditEncuestaRespuesta.DataRowEditEncuestaRespuesta).ItemDetail.Respuesta)
     End Sub
@@ -397,5 +401,8 @@ Public Class SurveyTests
         objCheckList.RemoveItem(objEs.Identifier)
         Assert.Equal({1, 1}, {objForm.Idiomas.Count, objForm.Traducciones.Count})
         Assert.Equal({objEn.Identifier, objEn.Identifier}, {objForm.Idiomas(0).Idioma.Identifier, objForm.Traducciones(0).Idioma.Identifier})
+        ' A translation whose language is cleared is passed over by the lookup by language.
+        objForm.Traducciones(0).Idioma = Nothing
+        Assert.Null(objForm.Traducciones.ItemIdioma(objEn))
     End Sub
 End Class

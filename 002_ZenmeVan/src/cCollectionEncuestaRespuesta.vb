@@ -192,11 +192,11 @@ Public Class cCollectionEncuestaRespuesta
       If e.Column Is p_dtcIDCuestion Then
         CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.IDCuestion = CInt(CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column))
       ElseIf e.Column Is p_dtcRespuesta Then
-        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.Respuesta = CStr(CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column))
+        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.Respuesta = CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column).ToString
       ElseIf e.Column Is p_dtcIDValor Then
-        ' IDValor is converted to Integer? because the object's property is nullable. The other
-        ' three columns are converted to plain values.
-        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.IDValor = CType(CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column), Integer?)
+        ' IDValor is converted to Integer? because the object's property is nullable; a cleared
+        ' cell gives Nothing. The other three columns are converted to plain values.
+        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.IDValor = If(IsDBNull(e.DataRowEdit(e.Column)), Nothing, CType(e.DataRowEdit(e.Column), Integer?))
       ElseIf e.Column Is p_dtcOtroValor Then
         CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.OtroValor = CBool(CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column))
       End If
@@ -245,7 +245,7 @@ Public Class cCollectionEncuestaRespuesta
 
   Public Overloads Function Add(ByVal Detail As cEncuestaRespuesta) As Integer
 
-    MyBase.Add(Detail)
+    Return MyBase.Add(Detail)
 
   End Function
 
@@ -302,7 +302,7 @@ Public Class cCollectionEncuestaRespuesta
                                          CType(brasaRio.Config.Common.Config.ConnectionBD, System.Data.OleDb.OleDbConnection))
         cmdSelect.CommandType = CommandType.Text
         cmdSelect.Transaction = CType(Me.GetTransaction(), OleDb.OleDbTransaction)
-        Return SelectSqlCommand
+        Return cmdSelect
       ' Any provider other than SQL or OleDb gets no command.
       Case Else
         Return Nothing

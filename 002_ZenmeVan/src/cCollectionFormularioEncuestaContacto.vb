@@ -29,7 +29,7 @@ Public Class cCollectionFormularioEncuestaContacto
     End Property
 
     Public Overloads Function Add(ByVal Detail As cFormularioEncuestaContacto) As Integer
-        MyBase.Add(Detail)
+        Return MyBase.Add(Detail)
     End Function
 
     Public Shadows ReadOnly Property Container() As cFormularioEncuesta

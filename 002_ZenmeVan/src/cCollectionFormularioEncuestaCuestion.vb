@@ -236,7 +236,7 @@ Public Class cCollectionFormularioEncuestaCuestion
     End Property
 
     Public Function Add(ByVal Detail As cFormularioEncuestaCuestion) As Integer
-        MyBase.Add(Detail)
+        Return MyBase.Add(Detail)
     End Function
 
     Public Shadows ReadOnly Property Container() As cFormularioEncuesta

@@ -28,7 +28,7 @@ Public Class cCollectionFormularioEncuestaCuestionIdioma
         End Get
     End Property
     Overloads Function Add(ByVal Detail As cFormularioEncuestaCuestionIdioma) As Integer
-        MyBase.Add(Detail)
+        Return MyBase.Add(Detail)
     End Function
     Public ReadOnly Property Container As cFormularioEncuestaCuestion
         Get
@@ -95,8 +95,7 @@ Public Class cCollectionFormularioEncuestaCuestionIdioma
             If Idioma Is Nothing Then Return Nothing
             For i As Integer = 0 To Me.Count - 1
                 ' This is a linear scan, and the first item with a matching identifier wins.
-                ' An item whose Idioma is Nothing makes this throw.
-                If Me(i).Idioma.Identifier = Idioma.Identifier Then
+                If Me(i).Idioma IsNot Nothing AndAlso Me(i).Idioma.Identifier = Idioma.Identifier Then
                     Return Me(i)
                 End If
             Next
@@ -146,9 +145,9 @@ Public Class cCollectionFormularioEncuestaCuestionIdioma
             ' item.
             If e.Column Is Me.p_dtcIdioma Then
             ElseIf e.Column Is Me.p_dtcTexto Then
-                CType(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionIdioma).ItemDetail.Texto = CType(e.DataRowEdit(e.Column), String)
+                CType(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionIdioma).ItemDetail.Texto = e.DataRowEdit(e.Column).ToString
             ElseIf e.Column Is Me.p_dtcObservaciones Then
-                CType(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionIdioma).ItemDetail.Observaciones = CType(e.DataRowEdit(e.Column), String)
+                CType(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionIdioma).ItemDetail.Observaciones = e.DataRowEdit(e.Column).ToString
             End If
         End Sub
 

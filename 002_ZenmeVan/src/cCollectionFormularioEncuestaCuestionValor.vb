@@ -22,7 +22,7 @@ Public Class cCollectionFormularioEncuestaCuestionValor
         End Get
     End Property
     Public Overloads Function Add(ByVal Detail As cFormularioEncuestaCuestionValor) As Int32
-        MyBase.Add(Detail)
+        Return MyBase.Add(Detail)
     End Function
     Public Shadows ReadOnly Property Container() As cFormularioEncuestaCuestion
         Get
@@ -120,7 +120,7 @@ Public Class cCollectionFormularioEncuestaCuestionValor
         Private Sub DataTableEdit_ColumnEditChanged(ByVal Sender As brasaRio.BradeRen.DataTableEdit, ByVal e As brasaRio.BradeRen.DataTableEdit.DataColumnEditChangedEvent) Handles Me.ColumnEditChanged
 
             If e.Column Is p_dtcValor Then
-                DirectCast(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionValor).ItemDetail.Valor = CType(e.DataRowEdit(e.Column), String)
+                DirectCast(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionValor).ItemDetail.Valor = e.DataRowEdit(e.Column).ToString
             ElseIf e.Column Is p_dtcOrden Then
                 DirectCast(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionValor).ItemDetail.Orden = CType(e.DataRowEdit(e.Column), Int32)
             ElseIf e.Column Is p_dtcValorPredeterminado Then

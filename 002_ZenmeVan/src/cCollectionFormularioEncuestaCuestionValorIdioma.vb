@@ -30,7 +30,7 @@ Public Class cCollectionFormularioEncuestaCuestionValorIdioma
     End Property
 
     Public Overloads Function Add(ByVal Detail As cFormularioEncuestaCuestionValorIdioma) As Integer
-        MyBase.Add(Detail)
+        Return MyBase.Add(Detail)
     End Function
 
 #End Region
@@ -106,7 +106,7 @@ Public Class cCollectionFormularioEncuestaCuestionValorIdioma
             End If
             Dim i As Integer
             For i = 0 To Me.Count - 1
-                If Me(i).Idioma.Identifier = Idioma.Identifier Then
+                If Me(i).Idioma IsNot Nothing AndAlso Me(i).Idioma.Identifier = Idioma.Identifier Then
                     Return Me(i)
                 End If
             Next
@@ -166,7 +166,7 @@ Public Class cCollectionFormularioEncuestaCuestionValorIdioma
         Private Sub DataTableEdit_ColumnEditChanged(ByVal Sender As brasaRio.BradeRen.DataTableEdit, ByVal e As brasaRio.BradeRen.DataTableEdit.DataColumnEditChangedEvent) Handles MyBase.ColumnEditChanged
             If e.Column Is Me.p_dtcIdioma Then
             ElseIf e.Column Is Me.p_dtcTextoValor Then
-                CType(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionValorIdioma).ItemDetail.TextoValor = CType(e.DataRowEdit.Item(e.Column), String)
+                CType(e.DataRowEdit, DataRowEditFormularioEncuestaCuestionValorIdioma).ItemDetail.TextoValor = e.DataRowEdit.Item(e.Column).ToString
             End If
         End Sub
 

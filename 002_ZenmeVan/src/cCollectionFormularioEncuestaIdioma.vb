@@ -28,7 +28,7 @@ Public Class cCollectionFormularioEncuestaIdioma
     End Property
 
     Public Overloads Function Add(ByVal Detail As cFormularioEncuestaIdioma) As Integer
-        MyBase.Add(CType(Detail, cBaseFD.cDetailsFD))
+        Return MyBase.Add(CType(Detail, cBaseFD.cDetailsFD))
     End Function
 
     Public Shadows ReadOnly Property Container() As cFormularioEncuesta

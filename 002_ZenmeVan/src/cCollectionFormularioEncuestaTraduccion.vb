@@ -36,12 +36,8 @@ Public Class cCollectionFormularioEncuestaTraduccion
         End Get
     End Property
 
-    ''' <summary>
-    ''' Returns 0 whatever position the detail takes.
-    ''' </summary>
     Public Shadows Function Add(ByVal Detail As cFormularioEncuestaTraduccion) As Integer
-        MyBase.Add(Detail)
-        Return 0
+        Return MyBase.Add(Detail)
     End Function
 
     Public Shadows ReadOnly Property Container() As cFormularioEncuesta
@@ -216,15 +212,15 @@ Public Class cCollectionFormularioEncuestaTraduccion
 
             If e.Column Is p_dtcIdioma Then Exit Sub
             If e.Column Is p_dtcNombre Then
-                CType(e.DataRowEdit, DataRowEditFormularioEncuestaTraduccion).ItemDetail.Nombre = CStr(e.DataRowEdit(e.Column))
+                CType(e.DataRowEdit, DataRowEditFormularioEncuestaTraduccion).ItemDetail.Nombre = e.DataRowEdit(e.Column).ToString
                 Exit Sub
             End If
             If e.Column Is p_dtcDescripcion Then
-                CType(e.DataRowEdit, DataRowEditFormularioEncuestaTraduccion).ItemDetail.Descripcion = CStr(e.DataRowEdit(e.Column))
+                CType(e.DataRowEdit, DataRowEditFormularioEncuestaTraduccion).ItemDetail.Descripcion = e.DataRowEdit(e.Column).ToString
                 Exit Sub
             End If
             If e.Column Is p_dtcMensajeFin Then
-                CType(e.DataRowEdit, DataRowEditFormularioEncuestaTraduccion).ItemDetail.MensajeFin = CStr(e.DataRowEdit(e.Column))
+                CType(e.DataRowEdit, DataRowEditFormularioEncuestaTraduccion).ItemDetail.MensajeFin = e.DataRowEdit(e.Column).ToString
                 Exit Sub
             End If
         End Sub
@@ -238,7 +234,7 @@ Public Class cCollectionFormularioEncuestaTraduccion
             If Idioma Is Nothing Then Return Nothing
             Dim i As Integer
             For i = 0 To Count - 1
-                If Item(i).Idioma.Identifier = Idioma.Identifier Then
+                If Item(i).Idioma IsNot Nothing AndAlso Item(i).Idioma.Identifier = Idioma.Identifier Then
                     Return Item(i)
                 End If
             Next

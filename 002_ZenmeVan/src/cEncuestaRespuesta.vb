@@ -123,7 +123,7 @@ Public Class cEncuestaRespuesta
               ' different. Clearing the value therefore still raises IDValorChanged.
               If Not p_intIDValor.Equals(Value) Then
                   p_intIDValor = Value
-                  ValidateInteger("IDValor", Value, , , )
+                  ValidateInteger("IDValor", Value.GetValueOrDefault, , , )
                   RaiseEvent IDValorChanged(Me, ArgumentPropertyChanged)
               End If
 

@@ -28,7 +28,7 @@ Public Class cPublicador
     Dim p_intIDIdioma As Integer = -1
     Dim p_bytTipo As Byte
     Dim p_intIdentAddS As Integer
-    Dim p_strPassword As String = "pass"
+    Dim p_strPassword As String
     Dim p_boolRegistrado As Boolean
     Dim p_strMailHost As String
     Dim p_intMailPort As Integer = 25
