@@ -7,12 +7,15 @@ Public Class DatabaseTests
         Db.Load()
     End Sub
 
-    ' B1: the setting opens the shared connection; a wrong password throws; UnloadConfig drops it.
+    ' B1: the setting opens the shared connection; a wrong password throws; UnloadConfig closes
+    ' and drops it.
     <Fact>
     Public Sub LoadConfigOpensAndAWrongPasswordThrows()
-        Assert.Equal(ConnectionState.Open, Common.Config.ConnectionBD.State)
+        Dim cnnLoaded = Common.Config.ConnectionBD
+        Assert.Equal(ConnectionState.Open, cnnLoaded.State)
         Common.UnloadConfig()
         Assert.Null(Common.Config)
+        Assert.Equal(ConnectionState.Closed, cnnLoaded.State)
         Assert.Throws(Of SqlException)(Sub() Common.LoadConfig(Db.ConnectionString.Replace("Password=zenmevan", "Password=wrong")))
         Assert.Null(Common.Config)
         Db.Load()

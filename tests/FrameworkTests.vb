@@ -98,7 +98,27 @@ Public Class FrameworkTests
         objHooked.OpenHere(objForm.Identifier)
         Assert.Equal(2, objHooked.Contactos.Count)
         Assert.Equal("B2 c2", objHooked.Contactos(1).Contacto.Nombre)
+        ' A record that joined the batch is not left opening.
+        Assert.False(objOpened.Publicador.Opening Or objHooked.Contactos(0).Contacto.Opening)
+
+        ' A record whose load opens another of its own class gets that one loaded too.
+        Dim objChained As New cIdiomaChained With {.IDOther = SurveyTests.NuevoIdioma("B2 other", "xx-XX").Identifier}
+        objChained.OpenHere(objIdioma.Identifier)
+        Assert.Equal("B2 other", objChained.Other.Idioma)
     End Sub
+
+    ''' <summary>A language whose load opens another language, as a record that refers to one of
+    ''' its own class does.</summary>
+    Private Class cIdiomaChained : Inherits cIdioma
+        Public IDOther As Integer, Other As cIdioma
+        Protected Overrides Sub LoadDataProperties(ByVal drData As DataRow)
+            MyBase.LoadDataProperties(drData)
+            Other = cIdioma.Open(IDOther)
+        End Sub
+        Public Sub OpenHere(ByVal intIdentifier As Integer)
+            OpenData(intIdentifier)
+        End Sub
+    End Class
 
     ''' <summary>A survey form with OpenData in reach, as cFormularioEncuesta.Open calls it, so a
     ''' caller can set up the object before the load.</summary>

@@ -293,7 +293,8 @@ Public Class ScreenTests
         Assert.Equal(strNombre & " es", objClone.Traducciones(0).Nombre)
     End Sub
     ' B11: Save is enabled only while the record has changes; Delete asks first and Cancel keeps
-    ' the record; Exit with pending changes asks: Cancel keeps the form open, Yes saves and closes.
+    ' the record; Clone and Exit with pending changes ask: Cancel keeps the record and the form
+    ' open, Yes saves and closes.
     <Fact>
     Public Sub SaveFollowsChangesAndDeleteAndExitAskFirst()
         Dim objForm = NewFormulario("B11 rules " & Tag, NewIdioma("B11 rules"))
@@ -311,12 +312,15 @@ Public Class ScreenTests
                   Click(frm, "tobEditData", 8)
                   Assert.Equal(objForm.Identifier, frm.Formulario.Identifier)
                   chk.Checked = False
+                  Click(frm, "tobEditData", 4)
+                  Assert.Equal({objForm.Identifier, 1}, {frm.Formulario.Identifier, frm.Formulario.Idiomas.Count})
                   Click(frm, "tobEditData", 0)
                   Assert.True(frm.Visible)
                   Click(frm, "tobEditData", 0)
                   Assert.True(frm.IsDisposed)
               End Sub,
               Reply(Messages.AskDeleteMaster, DialogResult.Cancel),
+              Reply(Messages.AskSaveChanges, DialogResult.Cancel),
               Reply(Messages.AskSaveChanges, DialogResult.Cancel),
               Reply(Messages.AskSaveChanges, DialogResult.Yes))
         Dim objStored = cFormularioEncuesta.Open(objForm.Identifier)
@@ -459,8 +463,9 @@ Public Class ScreenTests
 
     ' B14 in the survey form: the language combo lists the languages and <NULL>; F9 opens the
     ' languages form on the shown language, a language saved there is selected on return and
-    ' becomes the edit language; F8 empties the combo. A missing date shows blank, Delete empties
-    ' a date, Enter moves to the next control (which takes the emptied date) and PageUp back.
+    ' becomes the edit language, and a list read again keeps it; F8 empties the combo. A missing
+    ' date shows blank, Delete empties a date, Enter moves to the next control (which takes the
+    ' emptied date) and PageUp back.
     <Fact>
     Public Sub SurveyFormControlsEditLanguageAndDates()
         Dim objIdioma = NewIdioma("B14")
@@ -480,6 +485,8 @@ Public Class ScreenTests
                   Assert.Equal(strNew, CType(cmb.Value, cIdioma).Idioma)
                   Assert.Equal(strNew, frm.Formulario.IdiomaTexto.Idioma)
                   Assert.Equal(2, frm.Formulario.Idiomas.Count)
+                  cmb.LoadData(cIdioma.FindSqlCommand, "Idioma", True)
+                  Assert.Equal(strNew, cmb.Text)
                   Key(cmb, Keys.F8)
                   Assert.Null(cmb.Value)
                   Assert.Equal("<NULL>", cmb.Text)

@@ -154,12 +154,9 @@ Public Class frmFormularioEncuesta
     End Sub
 
     ''' <summary>
-    ''' F9 on the language combo: the languages form; the list is read again when it closes, so
-    ''' the combo can select a language saved there.
+    ''' F9 on the language combo: the languages form.
     ''' </summary>
     Private Function MostrarIdiomas(ByVal OpenIdentifier As Integer) As Form
-        Dim frm As New frmIdioma With {.OpenIdentifier = OpenIdentifier}
-        AddHandler frm.FormClosed, Sub() cmbIdioma.LoadData(cIdioma.FindSqlCommand, "Idioma", True)
-        Return frm
+        Return New frmIdioma With {.OpenIdentifier = OpenIdentifier}
     End Function
 End Class

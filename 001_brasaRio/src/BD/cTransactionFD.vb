@@ -65,7 +65,7 @@ Namespace BD
 		End Sub
 
 		Public Sub Dispose() Implements IDbTransaction.Dispose
-			Me.Transaction.Dispose()
+			If Not Transaction Is Nothing Then Me.Transaction.Dispose()
 		End Sub
 	End Class
 End Namespace

@@ -293,7 +293,9 @@ Namespace BradeRen
                 If intIdentifier < 1 Then Return Me
 
                 If intIdentifier <> Identifier Then
-                    SetOpening(True)
+                    ' Only an object that runs its own load is marked opening; one that joins a
+                    ' running load is filled by the root and is not left opening.
+                    SetOpening(Not Common.Config.Opening)
 
                     ' A load is already in progress, so this object joins the root's batch and is
                     ' filled by the root's loop rather than by its own query.
@@ -909,11 +911,11 @@ Namespace BradeRen
             Dim strSQL As String = "SELECT @@IDENTITY"
             Dim intID As Integer
             Dim comLoadData As SqlClient.SqlCommand = Nothing
+            Dim dtrDatos As SqlClient.SqlDataReader = Nothing
 
             Try
                 comLoadData = New SqlClient.SqlCommand(strSQL, cnnOrigen, TransactionFD)
 
-                Dim dtrDatos As SqlClient.SqlDataReader
                 dtrDatos = comLoadData.ExecuteReader
 
                 dtrDatos.Read()
@@ -931,6 +933,7 @@ Namespace BradeRen
                 ThrowMessageError(False, Nothing, ex, "")
             Finally
 
+                If Not dtrDatos Is Nothing Then dtrDatos.Close()
                 If Not comLoadData Is Nothing Then comLoadData.Dispose()
                 comLoadData = Nothing
 
@@ -947,11 +950,11 @@ Namespace BradeRen
             Dim strSQL As String = "SELECT TOP 1 Identifier FROM " & strNombreTabla & " ORDER BY Identifier DESC"
             Dim intID As Integer
             Dim comLoadData As Data.OleDb.OleDbCommand = Nothing
+            Dim dtrDatos As Data.OleDb.OleDbDataReader = Nothing
 
             Try
                 comLoadData = New Data.OleDb.OleDbCommand(strSQL, cnnOrigen, TransactionFD)
 
-                Dim dtrDatos As Data.OleDb.OleDbDataReader
                 dtrDatos = comLoadData.ExecuteReader
 
                 dtrDatos.Read()
@@ -969,6 +972,7 @@ Namespace BradeRen
                 ThrowMessageError(False, Nothing, ex, "")
             Finally
 
+                If Not dtrDatos Is Nothing Then dtrDatos.Close()
                 If Not comLoadData Is Nothing Then comLoadData.Dispose()
                 comLoadData = Nothing
 
@@ -1194,6 +1198,9 @@ Namespace BradeRen
                 Try
 
                     Dim strIDs As String = RecogerIds()
+                    ' Cleared before the rows are handed on, so an identifier of this class that
+                    ' one of them opens keeps the group pending for the next pass.
+                    PendientesActualizar = False
                     ' Rows from earlier passes stay in p_dtDatos, so only the rows from index
                     ' intCount onward are new. For example, with 3 old rows and 2 fetched, r runs
                     ' from 3 to 4.
@@ -1232,7 +1239,6 @@ Namespace BradeRen
                         objIdentificador = CType(p_hshIdentificadores.Item(intIdentifier.ToString), cClasesAAbrirItem)
                         objIdentificador.intDatos = r
                     Next
-                    PendientesActualizar = False
                 Catch ex As Exception
                     ThrowError(Me, "CargarDatos", ex)
                 Finally

@@ -63,7 +63,9 @@ Namespace BradeRen
 				' Read after ShowDialog returns, so this holds whatever the form reported when it
 				' closed.
 				Me.p_intIdentifierSelect = .IdentifierSelect
+				.Dispose()
 			End With
+			Return Me.p_intIdentifierSelect
 		End Function
 
 		Private Sub CargarDatos()

@@ -260,8 +260,8 @@ Namespace Config
 
 #Region "Dispose"
 		''' <summary>
-		''' Both Dispose paths end in Dispose(True), which drops the references this object holds
-		''' and suppresses finalization.
+		''' Both Dispose paths end in Dispose(True), which closes the connection, drops the
+		''' references this object holds and suppresses finalization.
 		''' </summary>
 		Friend Shadows Sub Dispose()
 			Me.Dispose(True)
@@ -272,7 +272,10 @@ Namespace Config
 		Private Shadows Sub Dispose(ByVal Disposing As Boolean)
 
 			If Not p_objRecursos Is Nothing Then p_objRecursos = Nothing
-			If Not Me.ConnectionBD Is Nothing Then p_cnnConnectionBD = Nothing
+			If Not Me.ConnectionBD Is Nothing Then
+				p_cnnConnectionBD.Dispose()
+				p_cnnConnectionBD = Nothing
+			End If
 			If Disposing Then GC.SuppressFinalize(Me)
 			p_objBradeRen = Nothing
 		End Sub

@@ -136,7 +136,7 @@ Public Class PropertyValidation
             ' Obtenemos los errores producidos en el control de escala si hay definido
             If strErrores = "" Then
                 strErrores = VerDecimales(strNameProperty, dblValue, intNumericScale)
-            Else
+            ElseIf VerDecimales(strNameProperty, dblValue, intNumericScale) <> "" Then
                 strErrores += vbNewLine & VerDecimales(strNameProperty, dblValue, intNumericScale)
             End If
         End If
@@ -145,7 +145,7 @@ Public Class PropertyValidation
         If ControlMaxMinValue(dblMinValue, dblMaxValue) Then
             If strErrores = "" Then
                 strErrores = ValidatedMaxMinValue(strNameProperty, dblValue, dblMinValue, dblMaxValue)
-            Else
+            ElseIf ValidatedMaxMinValue(strNameProperty, dblValue, dblMinValue, dblMaxValue) <> "" Then
                 strErrores += vbNewLine & ValidatedMaxMinValue(strNameProperty, dblValue, dblMinValue, dblMaxValue)
             End If
         End If
@@ -170,7 +170,9 @@ Public Class PropertyValidation
     Private Shared Function VerParteEntera(ByVal strNameProperty As String, ByVal Value As Double, _
                               ByVal intParteEntera As Integer) As String
 
-        If intParteEntera = 0 Then
+        ' Scale above precision leaves no integer-part limit. With 0 integer digits the limit is
+        ' 10^0 = 1, so only values below one pass.
+        If intParteEntera < 0 Then
             Return ""
         End If
 
@@ -196,7 +198,8 @@ Public Class PropertyValidation
         Dim intPosPointDecimal As Integer
         Dim strValue As String
         'Pasamos el valor a string
-        strValue = Value.ToString
+        ' Fixed-point text, so a small value such as 1E-05 shows its decimals.
+        strValue = Value.ToString("0." & New String("#"c, 38))
 
         If intParteDecimal > 0 Then
             'Buscamos la posición del separador decimal
@@ -433,9 +436,14 @@ Public Class PopertyValueBD
             Return Nothing  'Y si no hay imagen no se la asignamos
         Else
             ' Saves in the image's own RawFormat, so the stored bytes keep the original encoding.
+            ' An image made in memory has no encoder for its format and is saved as PNG.
             Dim streamImage As New System.IO.MemoryStream
             'Guardamos la imagen
-            imgValue.Save(streamImage, imgValue.RawFormat)
+            If imgValue.RawFormat.Equals(System.Drawing.Imaging.ImageFormat.MemoryBmp) Then
+                imgValue.Save(streamImage, System.Drawing.Imaging.ImageFormat.Png)
+            Else
+                imgValue.Save(streamImage, imgValue.RawFormat)
+            End If
             'la asignamos a un array de bytes para poder guardar la imagen
             Return streamImage.ToArray()
 

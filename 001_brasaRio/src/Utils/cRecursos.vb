@@ -11,6 +11,7 @@ Namespace Utils
     ''' </summary>
     Friend Class cRecursos
         Private p_objRManager As ResourceManager
+        Private p_objCulture As Globalization.CultureInfo
 
         ''' <summary>
         ''' Returns Nothing for a missing name, a non-image object or any lookup error; never
@@ -18,7 +19,7 @@ Namespace Utils
         ''' </summary>
         Public Function Image(ByVal strName As String) As Drawing.Image
             Try
-                Return CType(p_objRManager.GetObject(strName), Drawing.Image)
+                Return CType(p_objRManager.GetObject(strName, p_objCulture), Drawing.Image)
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -28,7 +29,7 @@ Namespace Utils
         ''' </summary>
         Public Function Text(ByVal strName As String) As String
             Try
-                Return p_objRManager.GetString(strName)
+                Return p_objRManager.GetString(strName, p_objCulture)
             Catch ex As Exception
                 Return ""
             End Try
@@ -38,6 +39,7 @@ Namespace Utils
             p_objRManager = New Resources.ResourceManager _
                             ("brasaRio.Recursos", _
                              Assembly.GetExecutingAssembly())
+            p_objCulture = New Globalization.CultureInfo(strCulture)
         End Sub
     End Class
 End Namespace

@@ -12,6 +12,8 @@ Public Class ComboBoxFDII
 
     Public Property ShowFormEdit() As dShowFormEdit
     Public Property NewInstance() As dNewInstance
+    ' The query of the last LoadData, run again when the edit form closes.
+    Private p_objSelectCommand As System.Data.IDbCommand
 
     Public Sub LoadData(ByVal SelectCommand As System.Data.IDbCommand, _
                         ByVal strDisplayMember As String, _
@@ -19,6 +21,7 @@ Public Class ComboBoxFDII
         ' Does nothing when the command is Nothing or the display member is empty, so any list
         ' already loaded stays. The query must return a column named Identifier.
         If Not SelectCommand Is Nothing And Not strDisplayMember = "" Then
+            p_objSelectCommand = SelectCommand
             MyBase.ValueMember = "Identifier"
             MyBase.DisplayMember = strDisplayMember
             LoadDataBD(SelectCommand, strDisplayMember, boolReloadData)
@@ -90,8 +93,12 @@ Public Class ComboBoxFDII
                 dtCombo.Rows.Add(drwNewRoComboFD)
 
                 MyBase.DataSource = dtCombo
-                ' The list starts on the none entry; p_objValue is not touched here.
-                MyBase.SelectedValue = -1
+                ' The list shows Value again, or the none entry when there is none.
+                If p_objValue Is Nothing Then
+                    MyBase.SelectedValue = -1
+                Else
+                    MyBase.SelectedValue = p_objValue.Identifier
+                End If
             Catch ex As Exception
                 utils.cUtils.ThrowMessageError(False, Nothing, ex, _
                 "ComboBoxFDII.LoadDataBD")
@@ -192,8 +199,10 @@ Public Class ComboBoxFDII
                 frmNavegate.ShowDialog()
                 'Recarga el combo
                 If TypeOf frmNavegate Is iFormEditMaster AndAlso Not NewInstance Is Nothing Then
+                    LoadData(p_objSelectCommand, MyBase.DisplayMember, True)
                     MyBase.SelectedValue = CType(frmNavegate, iFormEditMaster).OpenIdentifier
                 End If
+                frmNavegate.Dispose()
                 frmNavegate = Nothing
             End If
         Catch ex As Exception

@@ -249,6 +249,7 @@ Public Class DataGridEditFD
             frmEditDetail.WindowState = Windows.Forms.FormWindowState.Normal
             frmEditDetail.StartPosition = Windows.Forms.FormStartPosition.CenterParent
             frmEditDetail.ShowDialog()
+            frmEditDetail.Dispose()
             ' A detail deleted in the form can leave Mono's current cell past the last row.
             If CurrentRowIndex >= TableEdit.Rows.Count Then DataSource = DataSource
         End If

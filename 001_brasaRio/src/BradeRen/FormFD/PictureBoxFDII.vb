@@ -329,6 +329,8 @@ Public Class PictureBoxRootFDII
     End Property
 
     Private Sub SetImage(ByVal strRootImag As String)
+        ' The images shown here are loaded by this control, so the one replaced is released.
+        Dim imgOld As Image = Me.Image
 
         Try
 
@@ -349,22 +351,26 @@ Public Class PictureBoxRootFDII
             Me.SetInternalImage(Nothing)
 
         End Try
+        If Not imgOld Is Nothing Then imgOld.Dispose()
 
     End Sub
 
     Friend Overrides Function SetImageClass(ByRef imgImagen As Image, ByVal strRuta As String) As Boolean
         Try
+            Dim imgOld As Image = Me.Image
 
-            ' An empty path clears the picture; Delete passes one.
+            ' An empty path clears the picture; Delete passes one. Otherwise imgImagen is the
+            ' image LoadImage has just read from strRuta.
             If strRuta = "" Then
 
                 Me.SetInternalImage(Nothing)
 
             Else
 
-                Me.SetInternalImage(System.Drawing.Image.FromFile(strRuta))
+                Me.SetInternalImage(imgImagen)
 
             End If
+            If Not imgOld Is Nothing Then imgOld.Dispose()
 
             ' Set only after the load succeeds, so a failing file keeps the previous path and
             ' raises no event.

@@ -149,7 +149,7 @@ Namespace BradeRen.FormFD
                 ' Must be captured before NewDetailFD, which replaces DetailFD.
                 oldObject = DetailFD
                 NewDetailFD()
-                If Not DetailFD Is Nothing And Not oldObject Is Nothing Then
+                If Not DetailFD Is Nothing And Not oldObject Is Nothing And Not DetailFD Is oldObject Then
                     DetailFD.Clone(oldObject)
                 End If
             Catch ex As Exception

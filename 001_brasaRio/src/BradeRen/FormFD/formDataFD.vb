@@ -221,7 +221,7 @@ Namespace BradeRen.FormFD
                 ' master.
                 oldObject = MasterFD
                 NewMasterFD()
-                If Not MasterFD Is Nothing And Not oldObject Is Nothing Then
+                If Not MasterFD Is Nothing And Not oldObject Is Nothing And Not MasterFD Is oldObject Then
                     MasterFD.Clone(oldObject)
                 End If
             Catch ex As Exception
