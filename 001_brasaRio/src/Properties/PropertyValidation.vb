@@ -134,19 +134,21 @@ Public Class PropertyValidation
             ' Example: precision 5 with scale 2 leaves 3 integer digits.
             strErrores = VerParteEntera(strNameProperty, dblValue, intNumericPrecision - intNumericScale)
             ' Obtenemos los errores producidos en el control de escala si hay definido
+            Dim strDecimales As String = VerDecimales(strNameProperty, dblValue, intNumericScale)
             If strErrores = "" Then
-                strErrores = VerDecimales(strNameProperty, dblValue, intNumericScale)
-            ElseIf VerDecimales(strNameProperty, dblValue, intNumericScale) <> "" Then
-                strErrores += vbNewLine & VerDecimales(strNameProperty, dblValue, intNumericScale)
+                strErrores = strDecimales
+            ElseIf strDecimales <> "" Then
+                strErrores += vbNewLine & strDecimales
             End If
         End If
 
         'Obtenemos los errores producidos en el MaxMin si hay definido
         If ControlMaxMinValue(dblMinValue, dblMaxValue) Then
+            Dim strRango As String = ValidatedMaxMinValue(strNameProperty, dblValue, dblMinValue, dblMaxValue)
             If strErrores = "" Then
-                strErrores = ValidatedMaxMinValue(strNameProperty, dblValue, dblMinValue, dblMaxValue)
-            ElseIf ValidatedMaxMinValue(strNameProperty, dblValue, dblMinValue, dblMaxValue) <> "" Then
-                strErrores += vbNewLine & ValidatedMaxMinValue(strNameProperty, dblValue, dblMinValue, dblMaxValue)
+                strErrores = strRango
+            ElseIf strRango <> "" Then
+                strErrores += vbNewLine & strRango
             End If
         End If
 
