@@ -10,7 +10,7 @@ Namespace BD
 	''' Runs one SQL Server stored procedure on the shared connection, joined to the owner's
 	''' transaction when it has one.
 	''' </summary>
-	Friend Class cStoredProcedureFDXXX
+	Friend Class cStoredProcedureFD
 
 		Public Enum enumTypeSP As Byte
 			SPSelect = 1
@@ -22,7 +22,7 @@ Namespace BD
 #Region "Declarations"
 #Region "Attributes"
 		Private p_sqlcmdSP As SqlCommand
-		Private p_BradeRen As brasaRio.BradeRen.cBaseFD
+		Private p_objClassFD As brasaRio.BradeRen.cBaseFD
 		Private p_enmTypeSP As enumTypeSP
 #End Region
 
@@ -59,13 +59,13 @@ Namespace BD
 
 		Public ReadOnly Property TransactionFD() As cTransactionFD
 			Get
-				Return Me.BradeRen.TransactionFD
+				Return Me.ClassFD.TransactionFD
 			End Get
 		End Property
 
-		Public ReadOnly Property BradeRen() As brasaRio.BradeRen.cBaseFD
+		Public ReadOnly Property ClassFD() As brasaRio.BradeRen.cBaseFD
 			Get
-				Return Me.p_BradeRen
+				Return Me.p_objClassFD
 			End Get
 		End Property
 #End Region
@@ -118,13 +118,13 @@ Namespace BD
 		''' The shared connection must be a SqlConnection, or the cast throws. The transaction is
 		''' read once here, so one begun on the owner later is not used.
 		''' </summary>
-		Private Sub IniCommand(ByRef objBradeRen As brasaRio.BradeRen.cBaseFD)
+		Private Sub IniCommand(ByRef objClassFD As brasaRio.BradeRen.cBaseFD)
 			p_sqlcmdSP = New SqlCommand
 			p_sqlcmdSP.Connection = CType(brasaRio.Config.Common.Config.ConnectionBD, SqlConnection)
 			p_sqlcmdSP.CommandType = CommandType.StoredProcedure
 
-			If Not objBradeRen.TransactionFD Is Nothing Then
-				p_sqlcmdSP.Transaction = CType(objBradeRen.TransactionFD.Transaction, SqlTransaction)
+			If Not objClassFD.TransactionFD Is Nothing Then
+				p_sqlcmdSP.Transaction = CType(objClassFD.TransactionFD.Transaction, SqlTransaction)
 			End If
 		End Sub
 #End Region
@@ -133,16 +133,16 @@ Namespace BD
 		''' <summary>
 		''' Defaults to SPSelect, so Execute returns a result table unless another type is set.
 		''' </summary>
-		Public Sub New(ByRef objBradeRen As brasaRio.BradeRen.cBaseFD)
-			IniCommand(objBradeRen)
+		Public Sub New(ByRef objClassFD As brasaRio.BradeRen.cBaseFD)
+			IniCommand(objClassFD)
 			TypeSp = enumTypeSP.SPSelect
-			p_BradeRen = objBradeRen
+			p_objClassFD = objClassFD
 		End Sub
 
-		Public Sub New(ByRef objBradeRen As brasaRio.BradeRen.cBaseFD, _
+		Public Sub New(ByRef objClassFD As brasaRio.BradeRen.cBaseFD, _
 				ByVal enmTypeSP As enumTypeSP, _
 				ByVal strNameStoredProcedure As String)
-			Me.New(objBradeRen)
+			Me.New(objClassFD)
 
 			TypeSp = enmTypeSP
 			NameStoredProcedure = strNameStoredProcedure
