@@ -381,8 +381,7 @@ Namespace BradeRen
             Else
                 boolContains = False
             End If
-            If boolContains Then Return True
-            Return False
+            Return boolContains
         End Function
 
         ''' <summary>
@@ -413,7 +412,7 @@ Namespace BradeRen
             If Contains(strNombreClase, intIdentifier) Then
                 Dim objClasesAAbrir As cClasesAAbrir
                 objClasesAAbrir = CType(p_hshClases.Item(strNombreClase.ToUpper), cClasesAAbrir)
-                Return objClasesAAbrir.ObjetoPorIdentificador(CType(intIdentifier.ToString, Int32))
+                Return objClasesAAbrir.ObjetoPorIdentificador(intIdentifier)
             End If
 
         End Function
@@ -538,7 +537,7 @@ Namespace BradeRen
 
 #End Region
 
-#Region " Loading all ields of a table "
+#Region " Loading all fields of a table "
 
         ''' <summary>
         ''' Returns Nothing when no transaction is attached, that is, outside a save or delete.
@@ -684,7 +683,7 @@ Namespace BradeRen
                 ' With only child changes, the row itself is not written again and its current
                 ' identifier is kept.
                 If ChangedBase Then
-                    p_intIDNew = SaveDataBradeRen()
+                    p_intIDNew = SaveDataClassFD()
                 Else
                     p_intIDNew = Identifier
                 End If
@@ -705,8 +704,8 @@ Namespace BradeRen
 
         End Sub
 
-        Private Sub SaveBradeRen(ByVal objBradeRen As cBaseFD, ByVal objTransactionFD As cTransactionFD)
-            objBradeRen.SaveFriend(objTransactionFD)
+        Private Sub SaveClassFD(ByVal objClassFD As cBaseFD, ByVal objTransactionFD As cTransactionFD)
+            objClassFD.SaveFriend(objTransactionFD)
         End Sub
 
         Private Sub SaveListCollectionAndMasterData(ByVal objProperty As cBaseFD, ByVal objTransactionFD As cTransactionFD)
@@ -737,14 +736,14 @@ Namespace BradeRen
                 For i = 0 To objCollection.Count - 1
                     objD = objCollection.Item(i)
                     If objD.StateItem <> cBaseFD.cDetailsFD.enumStateDetail.Saved Then
-                        SaveBradeRen(objCollection.Item(i), objTransactionFD)
+                        SaveClassFD(objCollection.Item(i), objTransactionFD)
                     End If
                 Next
 
                 ' Deleted items are no longer in the item list. Their UDeleted state makes
-                ' SaveDataBradeRen issue a delete for each one.
+                ' SaveDataClassFD issue a delete for each one.
                 For i = 0 To objCollection.ItemsDeleted.Count - 1
-                    SaveBradeRen(CType(objCollection.ItemsDeleted.Item(i), cBaseFD), objTransactionFD)
+                    SaveClassFD(CType(objCollection.ItemsDeleted.Item(i), cBaseFD), objTransactionFD)
                 Next
 
 
@@ -758,7 +757,7 @@ Namespace BradeRen
             objMasterDataFD.SetTransactionFD(TransactionFD)
             Try
                 CType(objMasterDataFD, iClassConfOpenProperty).SetClassOpened(True)
-                SaveBradeRen(objMasterDataFD, objTransactionFD)
+                SaveClassFD(objMasterDataFD, objTransactionFD)
 
             Catch ex As Exception
                 ThrowMessageError(False, Me, ex, "SaveMasterDataFD")
@@ -804,7 +803,7 @@ Namespace BradeRen
         ''' Runs the command that TipoOperacionSave selects. It returns the object's identifier, or
         ''' -1 for a delete.
         ''' </summary>
-        Private Function SaveDataBradeRen() As Integer
+        Private Function SaveDataClassFD() As Integer
 
             With Me
                 Dim intIDObject As Integer = -1
@@ -871,7 +870,7 @@ Namespace BradeRen
 
                     Return intIDObject
                 Catch ex As Exception
-                    ThrowError(Me, "SaveDataBradeRen", ex)
+                    ThrowError(Me, "SaveDataClassFD", ex)
                 Finally
                     If objComand IsNot Nothing Then objComand.Dispose()
                     objComand = Nothing

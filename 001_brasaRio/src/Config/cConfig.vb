@@ -108,7 +108,7 @@ Namespace Config
 
 		Private p_cnnConnectionBD As IDbConnection
 
-		Private p_objBradeRen As brasaRio.BradeRen.cBaseFD
+		Private p_objClassOpening As brasaRio.BradeRen.cBaseFD
 #End Region
 
 #Region "Properties"
@@ -120,7 +120,7 @@ Namespace Config
 #End Region
 
 #Region "Events"
-		Friend Event eOpenFull(ByVal objBradeRen As brasaRio.BradeRen.cBaseFD)
+		Friend Event eOpenFull(ByVal objClassFD As brasaRio.BradeRen.cBaseFD)
 #End Region
 
 
@@ -156,16 +156,16 @@ Namespace Config
 		''' </summary>
 		Friend Property ClassOpening() As BradeRen.cBaseFD
 			Get
-				Return Me.p_objBradeRen
+				Return Me.p_objClassOpening
 			End Get
 
 			Set(ByVal Value As brasaRio.BradeRen.cBaseFD)
 				If Value Is Nothing Then
-					RaiseEvent eOpenFull(p_objBradeRen)
-					Me.p_objBradeRen = Value
+					RaiseEvent eOpenFull(p_objClassOpening)
+					Me.p_objClassOpening = Value
 				Else
 					If Value.Type = brasaRio.BradeRen.cBaseFD.enumTypeClass.MasterFD Or Value.AbrirDesdeBase Then
-						Me.p_objBradeRen = Value
+						Me.p_objClassOpening = Value
 					End If
 				End If
 			End Set
@@ -277,7 +277,7 @@ Namespace Config
 				p_cnnConnectionBD = Nothing
 			End If
 			If Disposing Then GC.SuppressFinalize(Me)
-			p_objBradeRen = Nothing
+			p_objClassOpening = Nothing
 		End Sub
 #End Region
 
