@@ -1,38 +1,38 @@
 Option Explicit On
 Option Strict On
 
-Imports System.Data.SqlDbType
+Imports System.Data.OleDb
 
 Namespace BD
 	Friend Module Functions
 		''' <summary>
-		''' Maps a numeric column type code to SqlDbType. Unlisted codes fall back to NVarChar,
-		''' never failing. Codes 128, 204 and 205 all give VarBinary, so the mapping cannot be
-		''' reversed.
+		''' Maps an OleDbType code to SqlDbType. Unlisted codes fall back to NVarChar, never
+		''' failing. Binary, VarBinary and LongVarBinary all give VarBinary, so the mapping cannot
+		''' be reversed.
 		''' </summary>
 		Public Function FindSQLDbType(ByVal intSQL As Integer) As SqlDbType
 			Select Case intSQL
-				Case 20 : Return BigInt
-				Case 128 : Return SqlDbType.VarBinary
-				Case 11 : Return SqlDbType.Bit
-				Case 129 : Return SqlDbType.Char
-				Case 6 : Return SqlDbType.Money
-				Case 135 : Return SqlDbType.DateTime
-				Case 5 : Return SqlDbType.Float
-				Case 72 : Return SqlDbType.UniqueIdentifier
-				Case 3 : Return SqlDbType.Int
-				Case 205 : Return SqlDbType.VarBinary
-				Case 201 : Return SqlDbType.VarChar
-				Case 203 : Return SqlDbType.NText
-				Case 131 : Return SqlDbType.Decimal
-				Case 4 : Return SqlDbType.Real
-				Case 2 : Return SqlDbType.SmallInt
-				Case 17 : Return SqlDbType.TinyInt
-				Case 204 : Return SqlDbType.VarBinary
-				Case 200 : Return SqlDbType.VarChar
-				Case 12 : Return SqlDbType.Variant
-				Case 202 : Return SqlDbType.NVarChar
-				Case 130 : Return SqlDbType.NChar
+				Case OleDbType.BigInt : Return SqlDbType.BigInt
+				Case OleDbType.Binary : Return SqlDbType.VarBinary
+				Case OleDbType.Boolean : Return SqlDbType.Bit
+				Case OleDbType.Char : Return SqlDbType.Char
+				Case OleDbType.Currency : Return SqlDbType.Money
+				Case OleDbType.DBTimeStamp : Return SqlDbType.DateTime
+				Case OleDbType.Double : Return SqlDbType.Float
+				Case OleDbType.Guid : Return SqlDbType.UniqueIdentifier
+				Case OleDbType.Integer : Return SqlDbType.Int
+				Case OleDbType.LongVarBinary : Return SqlDbType.VarBinary
+				Case OleDbType.LongVarChar : Return SqlDbType.VarChar
+				Case OleDbType.LongVarWChar : Return SqlDbType.NText
+				Case OleDbType.Numeric : Return SqlDbType.Decimal
+				Case OleDbType.Single : Return SqlDbType.Real
+				Case OleDbType.SmallInt : Return SqlDbType.SmallInt
+				Case OleDbType.UnsignedTinyInt : Return SqlDbType.TinyInt
+				Case OleDbType.VarBinary : Return SqlDbType.VarBinary
+				Case OleDbType.VarChar : Return SqlDbType.VarChar
+				Case OleDbType.Variant : Return SqlDbType.Variant
+				Case OleDbType.VarWChar : Return SqlDbType.NVarChar
+				Case OleDbType.WChar : Return SqlDbType.NChar
 				Case Else : Return SqlDbType.NVarChar
 			End Select
 		End Function

@@ -225,7 +225,6 @@ Public Class DataTableEdit
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
 
         p_hshRowItem = Nothing
-        p_hshRowItem = Nothing
         p_objColeccion = Nothing
 
         MyBase.Dispose(disposing)

@@ -97,13 +97,12 @@ Namespace BradeRen
 		End Sub
 
 		Private Sub CrearSchemaDatosDataColumn(ByRef dtSchema As DataTable)
-			Dim byt() As Byte = New Byte() {0}
 			Dim dtColumn As DataColumn
 
 			For Each dtColumn In dtSchema.Columns
 				' Byte() columns are not added, so binary columns never get a column from the
 				' schema.
-				If Not dtColumn.DataType.Equals(byt.GetType) Then
+				If Not dtColumn.DataType.Equals(GetType(Byte())) Then
 					Me.Datos.Columns.Add(dtColumn.ColumnName)
 				End If
 			Next

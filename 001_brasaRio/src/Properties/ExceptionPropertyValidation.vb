@@ -14,7 +14,7 @@ Public Class ExceptionPropertyValidation
 
     Public Sub New(ByVal strMessage As String, ByVal objValue As Object)
         ' Chains to the full constructor with no inner exception.
-        Me.New(strMessage, objValue, CType(Nothing, Exception))
+        Me.New(strMessage, objValue, Nothing)
 
     End Sub
 

@@ -68,11 +68,8 @@ Namespace BradeRen.FormFD
             Dim dgtbTextColumn As DataGridColumnStyle
             Dim dclColumn As DataColumn
 
-            ' This one-element array is only used to get the Byte() type for the comparison below.
-            Dim strColumn As Byte()
-            strColumn = New Byte(0) {}
             For Each dclColumn In dtDatos.Columns
-                If Not (dclColumn.DataType.Equals(strColumn.GetType)) _
+                If Not (dclColumn.DataType.Equals(GetType(Byte()))) _
                         And Not (dclColumn.ColumnName.StartsWith("ID", StringComparison.Ordinal)) _
                         And Not (dclColumn.ColumnName = "Identifier") Then
                     If dclColumn.DataType.Equals(GetType(Boolean)) Then
@@ -92,7 +89,7 @@ Namespace BradeRen.FormFD
         End Function
         Private Sub ConfStyleTable(ByRef dgtsStyle As DataGridTableStyle)
             dgtsStyle.AlternatingBackColor = _
-                System.Drawing.Color.FromArgb(CType(200, Byte), CType(216, Byte), CType(223, Byte))
+                System.Drawing.Color.FromArgb(200, 216, 223)
             dgtsStyle.BackColor = System.Drawing.Color.Silver
         End Sub
 
@@ -159,9 +156,6 @@ Namespace BradeRen.FormFD
                 ' source.Current must be a DataRowView. DataSource only accepts a DataTable, whose
                 ' rows bind that way.
                 RaiseEvent eBeforeEdit(Me, New cArgumentEventBeforeEdit(rowNum, CType(source.Current.Row, DataRow)))
-                If instantText <> "" Then
-
-                End If
             End Sub
 
             Public Event eBeforeEdit As dBeforeEdit Implements iDataGridColumnStyleFD.eBeforeEdit

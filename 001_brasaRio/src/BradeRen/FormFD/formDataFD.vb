@@ -254,7 +254,7 @@ Namespace BradeRen.FormFD
 
         Private Function MessageAskSaveChanges() As MsgBoxResult
             Dim c As cMessageFD
-            c = New cMessageFD(Config.Common.Config.ConfigMessages.AskSaveChanges, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "")
+            c = New cMessageFD(Config.Common.Config.ConfigMessages.AskSaveChanges, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "")
             Return c.ShowMessage()
         End Function
 #End Region

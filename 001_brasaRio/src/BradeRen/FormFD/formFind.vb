@@ -125,9 +125,9 @@ Friend Class formFind
 
     Private Sub txtFiltro_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtFiltro.KeyPress
         Try
-            ' Chr(13) is Enter. This only runs when chkEnter is checked, and TextChanged filters
-            ' only when it is not.
-            If chkEnter.Checked And e.KeyChar = Chr(13) Then FiltraCampo()
+            ' Enter arrives as ControlChars.Cr. This only runs when chkEnter is checked, and
+            ' TextChanged filters only when it is not.
+            If chkEnter.Checked And e.KeyChar = ControlChars.Cr Then FiltraCampo()
         Catch ex As Exception
             ThrowMessageError(True, Nothing, ex, "Find")
         End Try
