@@ -33,10 +33,10 @@ Public Class cFormularioEncuesta
     Private p_bytDestino As Byte
     Private p_dttFPublicacion As DateTime
     ''' <summary>
-    ''' New forms start in state 1, the only state in which eBeforeSave and eBeforeDelete allow
-    ''' saving or deleting.
+    ''' New forms start in state EnEdicion, the only state in which eBeforeSave and eBeforeDelete
+    ''' allow saving or deleting.
     ''' </summary>
-    Private p_intIDEstado As Integer = 1
+    Private p_intIDEstado As Integer = cFormularioEncuestaEstado.enumIDEstado.EnEdicion
     Private p_strObservaciones As String
     Private p_boolPlantilla As Boolean
     Private p_intIdentCliente As Integer
@@ -46,7 +46,7 @@ Public Class cFormularioEncuesta
     ''' -1 means no publisher. LoadDataProperties opens a publisher only when the id is not -1.
     ''' </summary>
     Private p_intIDPublicador As Integer = -1
-    Private p_intIDTipo As Integer = 1
+    Private p_intIDTipo As Integer = cFormularioEncuestaTipo.enumIDTipos.Anonima
     Private p_strNombreFormulario As String
     Private p_boolPWeb As Boolean
     Private p_objEstado As cFormularioEncuestaEstado
@@ -375,7 +375,7 @@ Public Class cFormularioEncuesta
         ' An unsaved form has no surveys, so no query runs. Any failure, including an unknown
         ' provider, is rethrown with this message and the original as inner exception.
         If Me.Identifier = -1 Then Return 0
-        Dim number As Integer
+        Dim intNumeroEncuestas As Integer
         Dim cmmNumeroEncuentas As IDbCommand = Nothing
         Try
             Select Case TypeProvaiderBD
@@ -396,14 +396,14 @@ Public Class cFormularioEncuesta
             End Select
             ' ExecuteScalar gives Nothing when no row comes back, which CInt turns into 0. A
             ' DBNull value throws and is wrapped.
-            number = CInt(cmmNumeroEncuentas.ExecuteScalar)
+            intNumeroEncuestas = CInt(cmmNumeroEncuentas.ExecuteScalar)
         Catch ex As Exception
             Throw New Exception("Error al calcular el Numero de encuestas Introducidas.", ex)
         Finally
             If Not cmmNumeroEncuentas Is Nothing Then cmmNumeroEncuentas.Dispose()
             cmmNumeroEncuentas = Nothing
         End Try
-        Return number
+        Return intNumeroEncuestas
     End Function
 
 #End Region
@@ -446,18 +446,18 @@ Public Class cFormularioEncuesta
             Dim boolChange As Boolean
             Try
                 ' boolChange records whether the form should end up unchanged. An unedited form
-                ' gives True. An edited form in state 1 is saved first and also gives True. An
-                ' edited form in any other state gives False and stays marked changed.
+                ' gives True. An edited form in state EnEdicion is saved first and also gives True.
+                ' An edited form in any other state gives False and stays marked changed.
                 boolChange = Not Me.Changed
-                ' Pending edits are saved while the form is still in state 1, because after the
-                ' update below eBeforeSave would refuse them.
-                If Me.Estado.Identifier = 1 AndAlso Me.Changed Then
+                ' Pending edits are saved while the form is still in state EnEdicion, because after
+                ' the update below eBeforeSave would refuse them.
+                If Me.Estado.Identifier = cFormularioEncuestaEstado.enumIDEstado.EnEdicion AndAlso Me.Changed Then
                     boolChange = True
                     Me.Save(Nothing)
                 End If
                 ' The state goes through its own command instead of Save. The update command
-                ' leaves IDEstado out, and eBeforeSave refuses any state but 1, so Save could not
-                ' carry this change.
+                ' leaves IDEstado out, and eBeforeSave refuses any state but EnEdicion, so Save
+                ' could not carry this change.
                 cmmEstado = CmmCambiarEstado(NuevoEstado)
                 If Not cmmEstado Is Nothing Then
                     cmmEstado.ExecuteNonQuery()
@@ -597,7 +597,7 @@ Public Class cFormularioEncuesta
             ' Only defined members pass, so 0 and 3 through 255 throw. The check comes after the
             ' equality exit, so assigning the current value never throws.
             If Not [Enum].IsDefined(GetType(DetinoFormulario), Value) Then _
-                Throw New ComponentModel.InvalidEnumArgumentException("Value", CInt(CByte(Value)), GetType(DetinoFormulario))
+                Throw New ComponentModel.InvalidEnumArgumentException("Value", CInt(Value), GetType(DetinoFormulario))
             Me.p_bytDestino = ValidateByte("Destino", CByte(Value), 0, 0, "")
             RaiseEvent DestinoChanged(Me, Me.ArgumentPropertyChanged)
         End Set
@@ -766,9 +766,9 @@ Public Class cFormularioEncuesta
                     objExceptions.Enqueue("A formulario, le falta la traducción de la Descripción al Idioma " & Me.Traducciones(i).Idioma.Idioma & ".")
             Next
             For i = 0 To Me.Cuestiones.Count - 1
-                ' Questions with StateItem 1 or 3 are skipped. The rest add their own messages to
-                ' the same queue.
-                If (Me.Cuestiones(i).StateItem <> CType(3, cBaseFD.cDetailsFD.enumStateDetail)) And (Me.Cuestiones(i).StateItem <> CType(1, cBaseFD.cDetailsFD.enumStateDetail)) Then
+                ' Questions in state UDeleted or Saved are skipped. The rest add their own messages
+                ' to the same queue.
+                If (Me.Cuestiones(i).StateItem <> cBaseFD.cDetailsFD.enumStateDetail.UDeleted) And (Me.Cuestiones(i).StateItem <> cBaseFD.cDetailsFD.enumStateDetail.Saved) Then
                     Me.Cuestiones(i).ComprobarDatos(objExceptions)
                 End If
             Next
@@ -779,15 +779,15 @@ Public Class cFormularioEncuesta
     End Sub
 
     Private Sub cFormularioEncuesta_eBeforeDelete(ByVal Sender As brasaRio.BradeRen.cBaseFD, ByVal e As brasaRio.BradeRen.EventsFD.cArgumentCancelEvent) Handles MyBase.eBeforeDelete
-        ' Deleting is allowed only in state 1, the same rule as saving.
-        If Me.Estado.Identifier <> 1 Then _
+        ' Deleting is allowed only in state EnEdicion, the same rule as saving.
+        If Me.Estado.Identifier <> cFormularioEncuestaEstado.enumIDEstado.EnEdicion Then _
             Throw New Exception("En el estado actual del formulario no se pueden eliminar. Cambie al estado en edición.")
     End Sub
 
     Private Sub cFormularioEncuesta_eBeforeSave(ByVal Sender As brasaRio.BradeRen.cBaseFD, ByVal e As brasaRio.BradeRen.EventsFD.cArgumentCancelEvent) Handles MyBase.eBeforeSave
-        ' Saving is refused outside state 1 before any data check runs. CambiarEstado relies on
-        ' this order to save pending edits while still in state 1.
-        If Me.Estado.Identifier <> 1 Then _
+        ' Saving is refused outside state EnEdicion before any data check runs. CambiarEstado
+        ' relies on this order to save pending edits while still in state EnEdicion.
+        If Me.Estado.Identifier <> cFormularioEncuestaEstado.enumIDEstado.EnEdicion Then _
             Throw New Exception("En el estado actual del formulario no se pueden guadar los cambios. Cambie al estado en edición.")
         ComprobarDatos()
     End Sub
@@ -1018,15 +1018,15 @@ Public Class cFormularioEncuesta
                     oleDbAdapter = Nothing
                 End Try
             Case enumTypeProvaiderBD.SQL
-                Dim oleCommand As SqlClient.SqlCommand = CType(FindSqlCommand(), SqlClient.SqlCommand)
-                Dim oleDbAdapter As New SqlClient.SqlDataAdapter(oleCommand)
+                Dim sqlCmd As SqlClient.SqlCommand = CType(FindSqlCommand(), SqlClient.SqlCommand)
+                Dim sqlAdapter As New SqlClient.SqlDataAdapter(sqlCmd)
                 Try
-                    oleDbAdapter.Fill(dtsFormulario)
+                    sqlAdapter.Fill(dtsFormulario)
                 Finally
-                    oleCommand.Dispose()
-                    oleCommand = Nothing
-                    oleDbAdapter.Dispose()
-                    oleDbAdapter = Nothing
+                    sqlCmd.Dispose()
+                    sqlCmd = Nothing
+                    sqlAdapter.Dispose()
+                    sqlAdapter = Nothing
                 End Try
         End Select
         Return dtsFormulario
