@@ -154,15 +154,15 @@ Public Class cCollectionFormularioEncuestaCuestionValor
             ''' </summary>
             Private Sub IniDataRow()
                 UpdateValor()
-                AddHandler ItemDetail.ValorChanged, New brasaRio.BradeRen.EventsFD.dPropertyChanged(AddressOf ItemDetail_ValorChanged)
+                AddHandler ItemDetail.ValorChanged, AddressOf ItemDetail_ValorChanged
                 UpdateOrden()
-                AddHandler ItemDetail.OrdenChanged, New brasaRio.BradeRen.EventsFD.dPropertyChanged(AddressOf ItemDetail_OrdenChanged)
+                AddHandler ItemDetail.OrdenChanged, AddressOf ItemDetail_OrdenChanged
                 UpdateValorPredeterminado()
-                AddHandler ItemDetail.ValorPredeterminadoChanged, New brasaRio.BradeRen.EventsFD.dPropertyChanged(AddressOf ItemDetail_ValorPredeterminadoChanged)
+                AddHandler ItemDetail.ValorPredeterminadoChanged, AddressOf ItemDetail_ValorPredeterminadoChanged
                 UpdateOtroValor()
-                AddHandler ItemDetail.OtroValorChanged, New brasaRio.BradeRen.EventsFD.dPropertyChanged(AddressOf ItemDetail_OtroValorChanged)
+                AddHandler ItemDetail.OtroValorChanged, AddressOf ItemDetail_OtroValorChanged
                 UpdateIdentCliente()
-                AddHandler ItemDetail.IdentClienteChanged, New brasaRio.BradeRen.EventsFD.dPropertyChanged(AddressOf ItemDetail_IdentClienteChanged)
+                AddHandler ItemDetail.IdentClienteChanged, AddressOf ItemDetail_IdentClienteChanged
             End Sub
 
             ''' <summary>
@@ -267,17 +267,17 @@ Public Class cCollectionFormularioEncuestaCuestionValor
     Private Sub cCollectionFormularioEncuestaCuestionValor_eAfterItemDeleted(ByVal Sender As brasaRio.BradeRen.cBaseFD.cCollectionDetailsFD, ByVal e As brasaRio.BradeRen.EventsFD.cArgumentItemEvent) Handles MyBase.eAfterItemDeleted
         ' Renumbering is skipped while the collection is opening or saving, so loading or
         ' persisting rows never shifts stored orders.
-        If Not Sender.OpeningOrSaving Then ReOrdenarCuestiones(e.Item)
+        If Not Sender.OpeningOrSaving Then ReOrdenarValores(e.Item)
     End Sub
-    Private Sub ReOrdenarCuestiones(ByVal objCuestionEliminada As cFormularioEncuestaCuestionValor)
+    Private Sub ReOrdenarValores(ByVal objValorEliminado As cFormularioEncuestaCuestionValor)
         ' If the deleted option held the highest order, it equals UltimoOrden() + 1 and nothing
         ' above it needs shifting. Example: orders 1,2,3 and deleting 3 gives UltimoOrden 2, so
         ' there is no renumbering; deleting 2 gives UltimoOrden 3, so 3 becomes 2.
-        If objCuestionEliminada.Orden <> UltimoOrden() + 1 Then
-            ReOrdenarCuestiones(objCuestionEliminada.Orden)
+        If objValorEliminado.Orden <> UltimoOrden() + 1 Then
+            ReOrdenarValores(objValorEliminado.Orden)
         End If
     End Sub
-    Private Sub ReOrdenarCuestiones(ByVal intOrdenEliminado As Int32)
+    Private Sub ReOrdenarValores(ByVal intOrdenEliminado As Int32)
         Dim intIndice As Int32
 
         For intIndice = 0 To Me.Count - 1

@@ -313,13 +313,13 @@ Public Class cEncuesta : Inherits brasaRio.BradeRen.cBaseFD.cMasterFD
 
                 Try
                     odcCommand.CommandType = CommandType.StoredProcedure
-                    Dim oldParam As OleDb.OleDbParameter
+                    Dim oleParam As OleDb.OleDbParameter
 
-                    oldParam = odcCommand.Parameters.Add("@IDFormularioEncuesta", OleDb.OleDbType.Integer)
-                    oldParam.Value = intIDFormularioEncuesta
+                    oleParam = odcCommand.Parameters.Add("@IDFormularioEncuesta", OleDb.OleDbType.Integer)
+                    oleParam.Value = intIDFormularioEncuesta
 
-                    oldParam = odcCommand.Parameters.Add("@IDIdioma", OleDb.OleDbType.Integer)
-                    oldParam.Value = intIDIdioma
+                    oleParam = odcCommand.Parameters.Add("@IDIdioma", OleDb.OleDbType.Integer)
+                    oleParam.Value = intIDIdioma
 
                     ' Fill opens the connection if it is closed and closes it again
                     ' afterwards. An already open connection is left open.
@@ -387,16 +387,16 @@ Public Class cEncuesta : Inherits brasaRio.BradeRen.cBaseFD.cMasterFD
 
                 Try
                     odcCommand.CommandType = CommandType.StoredProcedure
-                    Dim oldParam As OleDb.OleDbParameter
+                    Dim oleParam As OleDb.OleDbParameter
 
                     ' OleDb binds stored procedure parameters by position, not by name. This
                     ' order must match the order the procedure declares, and it differs from
                     ' the SqlClient branch, which binds by name.
-                    oldParam = odcCommand.Parameters.Add("?IDIdioma", OleDb.OleDbType.Integer)
-                    oldParam.Value = intIDIdioma
+                    oleParam = odcCommand.Parameters.Add("?IDIdioma", OleDb.OleDbType.Integer)
+                    oleParam.Value = intIDIdioma
 
-                    oldParam = odcCommand.Parameters.Add("?IDFormularioEncuesta", OleDb.OleDbType.Integer)
-                    oldParam.Value = intIDFormularioEncuesta
+                    oleParam = odcCommand.Parameters.Add("?IDFormularioEncuesta", OleDb.OleDbType.Integer)
+                    oleParam.Value = intIDFormularioEncuesta
 
 
                     oddAdapter.Fill(dtsR)

@@ -542,18 +542,18 @@ Public Class cPublicador
     Private Shared Function CommandPublicadorAPP() As IDbCommand
         Select Case Nucleo.TypeProvaiderBD
             Case Nucleo.enumTypeProvaiderBD.SQL
-                Dim cmProfile As New SqlClient.SqlCommand(
+                Dim cmPublicadorAPP As New SqlClient.SqlCommand(
                                                             "SELECT TOP 1 Identifier " &
                                                             "FROM PUBLICADOR", CType(brasaRio.Config.Common.Config.ConnectionBD, SqlClient.SqlConnection))
-                cmProfile.CommandType = CommandType.Text
-                Return cmProfile
+                cmPublicadorAPP.CommandType = CommandType.Text
+                Return cmPublicadorAPP
 
             Case Nucleo.enumTypeProvaiderBD.OleDb
-                Dim cmProfile As New OleDb.OleDbCommand(
+                Dim cmPublicadorAPP As New OleDb.OleDbCommand(
                                                             "SELECT TOP 1 Identifier " &
                                                             "FROM PUBLICADOR", CType(brasaRio.Config.Common.Config.ConnectionBD, OleDb.OleDbConnection))
-                cmProfile.CommandType = CommandType.Text
-                Return cmProfile
+                cmPublicadorAPP.CommandType = CommandType.Text
+                Return cmPublicadorAPP
 
             Case Else
                 Return Nothing
