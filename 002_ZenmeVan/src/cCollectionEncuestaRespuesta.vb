@@ -190,15 +190,15 @@ Public Class cCollectionEncuestaRespuesta
     Private Sub DataTableEdit_ColumnEditChanged(ByVal Sender As brasaRio.BradeRen.DataTableEdit, ByVal e As brasaRio.BradeRen.DataTableEdit.DataColumnEditChangedEvent) Handles MyBase.ColumnEditChanged
 
       If e.Column Is p_dtcIDCuestion Then
-        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.IDCuestion = CInt(CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column))
+        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.IDCuestion = CInt(e.DataRowEdit(e.Column))
       ElseIf e.Column Is p_dtcRespuesta Then
-        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.Respuesta = CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column).ToString
+        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.Respuesta = e.DataRowEdit(e.Column).ToString
       ElseIf e.Column Is p_dtcIDValor Then
         ' IDValor is converted to Integer? because the object's property is nullable; a cleared
         ' cell gives Nothing. The other three columns are converted to plain values.
         CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.IDValor = If(IsDBNull(e.DataRowEdit(e.Column)), Nothing, CType(e.DataRowEdit(e.Column), Integer?))
       ElseIf e.Column Is p_dtcOtroValor Then
-        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.OtroValor = CBool(CType(e.DataRowEdit, DataRowEditEncuestaRespuesta)(e.Column))
+        CType(e.DataRowEdit, DataRowEditEncuestaRespuesta).ItemDetail.OtroValor = CBool(e.DataRowEdit(e.Column))
       End If
 
     End Sub

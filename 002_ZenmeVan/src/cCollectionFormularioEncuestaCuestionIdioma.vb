@@ -15,7 +15,7 @@ Public Class cCollectionFormularioEncuestaCuestionIdioma
     ''' The base collection calls this to create each item bound to this collection.
     ''' </summary>
     Public Overrides Function NewDetailCollection() As brasaRio.BradeRen.cBaseFD.cDetailsFD
-        Return New cFormularioEncuestaCuestionIdioma(CType(Me, cCollectionFormularioEncuestaCuestionIdioma))
+        Return New cFormularioEncuestaCuestionIdioma(Me)
     End Function
     Default Overloads ReadOnly Property Item(ByVal Index As Integer) As cFormularioEncuestaCuestionIdioma
         Get

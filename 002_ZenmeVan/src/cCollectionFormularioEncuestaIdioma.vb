@@ -28,7 +28,7 @@ Public Class cCollectionFormularioEncuestaIdioma
     End Property
 
     Public Overloads Function Add(ByVal Detail As cFormularioEncuestaIdioma) As Integer
-        Return MyBase.Add(CType(Detail, cBaseFD.cDetailsFD))
+        Return MyBase.Add(Detail)
     End Function
 
     Public Shadows ReadOnly Property Container() As cFormularioEncuesta
@@ -38,7 +38,7 @@ Public Class cCollectionFormularioEncuestaIdioma
     End Property
 
     Public Sub New(ByVal objContainer As cFormularioEncuesta)
-        MyBase.New(CType(objContainer, cBaseFD))
+        MyBase.New(objContainer)
     End Sub
 
     Public Overrides ReadOnly Property NameTable() As String
@@ -114,7 +114,7 @@ Public Class cCollectionFormularioEncuestaIdioma
         End Function
 
         Public Sub New(ByVal objCollection As cCollectionFormularioEncuestaIdioma)
-            MyBase.New(CType(objCollection, cBaseFD.cCollectionDetailsFD))
+            MyBase.New(objCollection)
             InitClass()
         End Sub
 
@@ -170,7 +170,7 @@ Public Class cCollectionFormularioEncuestaIdioma
 #End Region
 
             Public Sub New(ByVal rb As System.Data.DataRowBuilder, ByVal objDetail As cFormularioEncuestaIdioma)
-                MyBase.New(rb, CType(objDetail, cBaseFD.cDetailsFD))
+                MyBase.New(rb, objDetail)
                 IniDataRow()
             End Sub
 
@@ -195,7 +195,7 @@ Public Class cCollectionFormularioEncuestaIdioma
     ''' line up with AddItem and RemoveItem.
     ''' </summary>
     Public Function IdentifierDetail(ByVal Detail As BradeRen.cBaseFD.cDetailsFD) As Integer Implements brasaRioCtl.CheckListFDII.iCollectionCheckList.IdentifierDetail
-        Return Me.ItemID(CType(Detail, cBaseFD).Identifier).Idioma.Identifier
+        Return Me.ItemID(Detail.Identifier).Idioma.Identifier
     End Function
 
     Public Sub RemoveItem(ByVal intIdentifier As Integer) Implements brasaRioCtl.CheckListFDII.iCollectionCheckList.RemoveItem

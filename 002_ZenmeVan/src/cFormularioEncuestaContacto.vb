@@ -27,7 +27,7 @@ Public Class cFormularioEncuestaContacto
     ''' <summary>
     ''' Se produce cuando ha cambiado la propiedad Contacto
     ''' </summary>
-#Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event ContactoChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
+#Disable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event ContactoChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
     Public Event ContactoChanged As BradeRen.EventsFD.dPropertyChanged
 #Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event ContactoChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
 
@@ -39,7 +39,7 @@ Public Class cFormularioEncuestaContacto
         Get
             ' The contact is resolved from p_intIDContacto through GetFKBradeRen, with
             ' p_objContacto as the cached object and cContacto.NewInstance as the factory.
-            p_objContacto = CType(Me.GetFKBradeRen(p_intIDContacto, p_objContacto, New BradeRen.dNewInstance(AddressOf cContacto.NewInstance)), cContacto)
+            p_objContacto = CType(Me.GetFKBradeRen(p_intIDContacto, p_objContacto, AddressOf cContacto.NewInstance), cContacto)
             Return p_objContacto
         End Get
         Set(ByVal Value As cContacto)
@@ -100,9 +100,9 @@ Public Class cFormularioEncuestaContacto
 
                 ' OLE DB binds by position, so @IDContainer must come first to fill
                 ' IDFormularioEncuesta, followed by @IDContacto.
-                Param = Cmd.Parameters.Add("@IDContainer", OleDb.OleDbType.[Integer])
+                Param = Cmd.Parameters.Add("@IDContainer", OleDb.OleDbType.Integer)
                 Param.Value = Container.Identifier
-                Param = Cmd.Parameters.Add("@IDContacto", OleDb.OleDbType.[Integer])
+                Param = Cmd.Parameters.Add("@IDContacto", OleDb.OleDbType.Integer)
                 Param.Value = Properties.PopertyValueBD.GetValueFK(p_intIDContacto)
 
                 Return Cmd
@@ -136,7 +136,7 @@ Public Class cFormularioEncuestaContacto
                 Cmd.CommandType = CommandType.Text
                 Cmd.Transaction = GetTransaction()
 
-                Param = Cmd.Parameters.Add("@IDContacto", OleDb.OleDbType.[Integer])
+                Param = Cmd.Parameters.Add("@IDContacto", OleDb.OleDbType.Integer)
                 Param.Value = Properties.PopertyValueBD.GetValueFK(p_intIDContacto)
 
                 Return Cmd

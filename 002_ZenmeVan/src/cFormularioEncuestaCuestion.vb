@@ -202,7 +202,7 @@ Public Class cFormularioEncuestaCuestion
                 parameterCollection = sqlCmd.Parameters
                 ' Keys
                 parameter = parameterCollection.Add("@Identifier", SqlDbType.Int)
-                parameter.Value = CType(Me.Identifier, Integer)
+                parameter.Value = Me.Identifier
                 ' Fields
                 parameter = parameterCollection.Add("@Requerida", SqlDbType.Bit)
                 parameter.Value = p_boolRequerida

@@ -16,7 +16,7 @@ Public Class cFormularioEncuestaIdioma
     End Property
 
     Public Sub New(ByVal objContainer As cCollectionFormularioEncuestaIdioma)
-        MyBase.New(CType(objContainer, cBaseFD.cCollectionDetailsFD))
+        MyBase.New(objContainer)
     End Sub
 
     Public Overrides ReadOnly Property NameTable() As String
@@ -51,7 +51,7 @@ Public Class cFormularioEncuestaIdioma
     Protected Overrides Sub LoadDataProperties(ByVal drData As DataRow)
         ' -1 marks a row with no language key; any other value loads the language at once.
         p_intIDIdioma = Properties.PopertyValueBD.SetValueFK(drData("IDIdioma"))
-        If p_intIDIdioma <> -1 Then p_objIdioma = CType(cIdioma.Open(p_intIDIdioma), cIdioma)
+        If p_intIDIdioma <> -1 Then p_objIdioma = cIdioma.Open(p_intIDIdioma)
     End Sub
 
     ''' <summary>

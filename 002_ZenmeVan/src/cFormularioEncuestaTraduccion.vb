@@ -34,7 +34,7 @@ Public Class cFormularioEncuestaTraduccion
     ''' <summary>
     ''' Se produce cuando ha cambiado la propiedad Idioma
     ''' </summary>
-#Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event IdiomaChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
+#Disable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event IdiomaChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
     Public Event IdiomaChanged As BradeRen.EventsFD.dPropertyChanged
 #Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event IdiomaChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
 
@@ -46,7 +46,7 @@ Public Class cFormularioEncuestaTraduccion
     ''' <summary>
     ''' Se produce cuando ha cambiado la propiedad Nombre
     ''' </summary>
-#Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event NombreChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
+#Disable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event NombreChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
     Public Event NombreChanged As BradeRen.EventsFD.dPropertyChanged
 #Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event NombreChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
 
@@ -58,7 +58,7 @@ Public Class cFormularioEncuestaTraduccion
     ''' <summary>
     ''' Se produce cuando ha cambiado la propiedad Descripcion
     ''' </summary>
-#Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event DescripcionChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
+#Disable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event DescripcionChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
     Public Event DescripcionChanged As BradeRen.EventsFD.dPropertyChanged
 #Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event DescripcionChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
 
@@ -70,7 +70,7 @@ Public Class cFormularioEncuestaTraduccion
     ''' <summary>
     ''' Se produce cuando ha cambiado la propiedad MensajeFin
     ''' </summary>
-#Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event MensajeFinChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
+#Disable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event MensajeFinChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
     Public Event MensajeFinChanged As BradeRen.EventsFD.dPropertyChanged
 #Enable Warning BC42309 ' No hay doc XML para el miembro público visible 'Public Event MensajeFinChanged(ByVal Sender As BradeRen.cBaseFD, ByVal e As BradeRen.EventsFD.cArgumentSourceEvent)' al generar la documentación.
 
@@ -82,7 +82,7 @@ Public Class cFormularioEncuestaTraduccion
         Get
             ' The language is resolved from p_intIDIdioma through GetFKBradeRen, with p_objIdioma
             ' passed in as the cached object and cIdioma.NewInstance as the factory.
-            p_objIdioma = CType(Me.GetFKBradeRen(p_intIDIdioma, p_objIdioma, New BradeRen.dNewInstance(AddressOf cIdioma.NewInstance)), cIdioma)
+            p_objIdioma = CType(Me.GetFKBradeRen(p_intIDIdioma, p_objIdioma, AddressOf cIdioma.NewInstance), cIdioma)
             Return p_objIdioma
         End Get
         Set(ByVal Value As cIdioma)
@@ -215,9 +215,9 @@ Public Class cFormularioEncuestaTraduccion
                 Cmd.CommandType = CommandType.Text
                 Cmd.Transaction = GetTransaction()
 
-                Param = Cmd.Parameters.Add("@IDContainer", OleDb.OleDbType.[Integer])
+                Param = Cmd.Parameters.Add("@IDContainer", OleDb.OleDbType.Integer)
                 Param.Value = Container.Identifier
-                Param = Cmd.Parameters.Add("@IDIdioma", OleDb.OleDbType.[Integer])
+                Param = Cmd.Parameters.Add("@IDIdioma", OleDb.OleDbType.Integer)
                 Param.Value = Properties.PopertyValueBD.GetValueFK(p_intIDIdioma)
                 Param = Cmd.Parameters.Add("@Nombre", OleDb.OleDbType.VarChar)
                 Param.Value = Properties.PopertyValueBD.GetValueString(p_strNombre)
@@ -267,7 +267,7 @@ Public Class cFormularioEncuestaTraduccion
                 Cmd.CommandType = CommandType.Text
                 Cmd.Transaction = GetTransaction()
 
-                Param = Cmd.Parameters.Add("@IDIdioma", OleDb.OleDbType.[Integer])
+                Param = Cmd.Parameters.Add("@IDIdioma", OleDb.OleDbType.Integer)
                 Param.Value = Properties.PopertyValueBD.GetValueFK(p_intIDIdioma)
                 Param = Cmd.Parameters.Add("@Nombre", OleDb.OleDbType.VarChar)
                 Param.Value = Properties.PopertyValueBD.GetValueString(p_strNombre)
