@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Installs MariaDB where it is missing, starts it on 127.0.0.1, creates the AS_ENCUESTA database
-# and its login from 002_ZenmeVan/sql where that database is missing (with --fresh, it drops it
+# and its login from ZenmeVan/sql where that database is missing (with --fresh, it drops it
 # first), then builds and starts the SQL Server stand-in (stubs/SqlServer) on 127.0.0.1:1433 in
 # front of it.
 set -euo pipefail
@@ -21,7 +21,7 @@ if ! mariadb -e "USE AS_ENCUESTA" 2>/dev/null; then
     CREATE USER IF NOT EXISTS 'zenmevan'@'127.0.0.1' IDENTIFIED BY 'zenmevan';
     GRANT ALL ON AS_ENCUESTA.* TO 'zenmevan'@'localhost';
     GRANT ALL ON AS_ENCUESTA.* TO 'zenmevan'@'127.0.0.1';"
-  for f in 002_ZenmeVan/sql/*.sql; do mariadb AS_ENCUESTA < "$f"; done
+  for f in ZenmeVan/sql/*.sql; do mariadb AS_ENCUESTA < "$f"; done
 fi
 pkill -f 'SqlServer.exe' || true
 dotnet build stubs/SqlServer/SqlServer.vbproj -v q -nologo >/dev/null

@@ -161,7 +161,7 @@ Public Class ScreenTests
     ' from its own setting and opens its main window, the survey-form editor, and keeps running.
     <Fact>
     Public Sub ProgramStartsAndOpensTheSurveyFormEditor()
-        Dim strExe = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../002_ZenmeVan/src/bin/Debug/net48/ZenmeVan.exe"))
+        Dim strExe = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../ZenmeVan/src/bin/Debug/net48/ZenmeVan.exe"))
         Dim intBefore = WindowsTitled("ZenmeVan")
         Using prc = Process.Start(New ProcessStartInfo("mono", """" & strExe & """") With {.UseShellExecute = False})
             Try

@@ -1,7 +1,7 @@
--- AS_ENCUESTA: tables, views and stored procedures that ZenmeVan (002_ZenmeVan/src) and its
--- framework brasaRio (001_brasaRio/src) call through the SQL Server stand-in in stubs/SqlServer.
+-- AS_ENCUESTA: tables, views and stored procedures that ZenmeVan (ZenmeVan/src) and its
+-- framework brasaRio (brasaRio/src) call through the SQL Server stand-in in stubs/SqlServer.
 -- MariaDB SQL, loaded by scripts/database.sh into an empty database:
---     mariadb AS_ENCUESTA < 002_ZenmeVan/sql/AS_ENCUESTA.sql
+--     mariadb AS_ENCUESTA < ZenmeVan/sql/AS_ENCUESTA.sql
 -- Per table: TABLE_SPI (insert, new key in OUT IDNew), TABLE_SPU and TABLE_SPD (by Identifier) and
 -- TABLE_SPS (rows for an identifier list such as "7,12,"; a collection's rows are selected by the
 -- container key and return it as Container). Inside the procedures a parameter shadows a column of
